@@ -90,7 +90,7 @@ Partial Public Class frmMain
     ''' Sends one message per row of dv and adds to good and bad without resetting them, so the
     ''' caller's starting values are included in the totals. Row columns must be in the order read
     ''' below: first name, last name, email, company, two address lines, city, state, zip, phone,
-    ''' fax.
+    ''' fax, entry_id.
     ''' </summary>
     Public Function SendEmails(ByVal dv As DataView, ByVal fromName As String, ByVal fromEmail As String, ByVal subject As String, ByVal mailType As Integer, ByVal altText As String, ByVal html As String, ByVal server As String, ByRef good As Integer, ByRef bad As Integer) As Boolean
         disablePages()
@@ -144,7 +144,7 @@ Partial Public Class frmMain
                     zipcode = dv.Item(i).Item(8).ToString & ""
                     phone = dv.Item(i).Item(9).ToString & ""
                     fax = dv.Item(i).Item(10).ToString & ""
-                    tagId = getLongValue(dv.Item(i).Item(10).ToString)
+                    tagId = getLongValue(dv.Item(i).Item(11).ToString)
 
                     Label8.Text = email
                     ' Repaints the label now so the address being sent is shown while the loop

@@ -10,6 +10,119 @@ Partial Public Class frmMain
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents AxWebBrowser1 As AxSHDocVw.AxWebBrowser
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
+    Friend WithEvents ContextMenu2 As System.Windows.Forms.ContextMenu
+    Friend WithEvents ContextMenu3 As System.Windows.Forms.ContextMenu
+    Friend WithEvents ContextMenu4 As System.Windows.Forms.ContextMenu
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupM1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupM2 As System.Windows.Forms.GroupBox
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents ListView2 As System.Windows.Forms.ListView
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents ListView4 As System.Windows.Forms.ListView
+    Friend WithEvents ListView5 As System.Windows.Forms.ListView
+    Friend WithEvents ListView6 As System.Windows.Forms.ListView
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents MenuBtnEditMail As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents TabPage0 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents TextControl1 As TXTextControl.TextControl
+    Friend WithEvents ToolBarButton2 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton3 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton4 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton5 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton6 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents btnAddRecord As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnDeleteAll As System.Windows.Forms.Button
+    Friend WithEvents btnDeleteRecord As System.Windows.Forms.Button
+    Friend WithEvents btnDleteS As System.Windows.Forms.Button
+    Friend WithEvents btnEditRecord As System.Windows.Forms.Button
+    Friend WithEvents btnGetIp As System.Windows.Forms.Button
+    Friend WithEvents btnSendAll As System.Windows.Forms.Button
+    Friend WithEvents btnSendTest As System.Windows.Forms.Button
+    Friend WithEvents cmbMailingList As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbTemplates As System.Windows.Forms.ComboBox
+    Friend WithEvents lblListName As System.Windows.Forms.Label
+    Friend WithEvents rbPTp0 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtMethod1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtMethod2 As System.Windows.Forms.RadioButton
+    Friend WithEvents toolbarButton1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents toolbarImageList As System.Windows.Forms.ImageList
+    Friend WithEvents txtCampaignName As System.Windows.Forms.TextBox
+    Friend WithEvents txtCompanyName As System.Windows.Forms.TextBox
+    Friend WithEvents txtDays As System.Windows.Forms.NumericUpDown
+    Friend WithEvents txtFromEmail As System.Windows.Forms.TextBox
+    Friend WithEvents txtIP As System.Windows.Forms.TextBox
+    Friend WithEvents txtMailServer As System.Windows.Forms.TextBox
+    Friend WithEvents txtTestEmail As System.Windows.Forms.TextBox
+
 #End Region
 
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
@@ -52,7 +165,7 @@ Partial Public Class frmMain
     ''' selected rows. Single quotes are doubled so a name like O'Brien stays inside the SQL string
     ''' literal.
     ''' </summary>
-    Private Sub btnLabels_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnLabels_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLabels.Click
         Dim n As Integer
         Dim k As Long
         Dim strQuery, strContactName As String
@@ -86,7 +199,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Same flow as btnLabels_Click, but it opens the envelope printer form.
     ''' </summary>
-    Private Sub btnEnvelopes_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnEnvelopes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnvelopes.Click
         Dim n As Integer
         Dim k As Long
         Dim strQuery, strContactName As String
@@ -114,26 +227,26 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         LoadNewListForm()
     End Sub
 
-    Private Sub MenuItem7_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
         LoadListForm()
     End Sub
 
-    Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         LoadMailForm(0)
     End Sub
 
-    Private Sub MenuItem12_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
         Application.Exit()
     End Sub
-    Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
         System.Diagnostics.Process.Start("http://www.vendor.example/software/smartmailer/help/")
 
     End Sub
-    Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
         If P_frmAbout Is Nothing Then
             P_frmAbout = New frmAbout
             P_frmAbout.ShowDialog()
@@ -142,17 +255,17 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub MenuItem9_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         LoadMailEditor(0)
     End Sub
 
-    Private Sub ButtonP_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ButtonP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonP.Click
         SetPrinting()
     End Sub
     ''' <summary>
     ''' Selects every row first because printMail prints only rows whose Selected flag is set.
     ''' </summary>
-    Private Sub btnPrintFull_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnPrintFull_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintFull.Click
         Dim lvi As New ListViewItem
 
         If ListView7.Items.Count > 0 Then
@@ -212,8 +325,8 @@ Partial Public Class frmMain
     End Sub
 
     Private prName As String
-    Private o_MyDelegateP As printMailDelegate
-    Private o_MyCallbackP As System.AsyncCallback
+    Private o_MyDelegateP As New printMailDelegate(AddressOf printMail)
+    Private o_MyCallbackP As New System.AsyncCallback(AddressOf printMailComplete)
     Public Delegate Function SendEmailsDelegate(ByVal dv As DataView, ByVal fromName As String, ByVal fromEmail As String, ByVal subject As String, ByVal mailType As Integer, ByVal altText As String, ByVal html As String, ByVal server As String, ByRef good As Integer, ByRef bad As Integer) As Boolean
     Delegate Function printMailDelegate() As Boolean
 
@@ -221,7 +334,7 @@ Partial Public Class frmMain
     ''' This only sets a flag. printMail checks it before each row, so a page already passed to
     ''' TextControl2.Print still finishes.
     ''' </summary>
-    Private Sub btnCancelP_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnCancelP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelP.Click
         'tell the poor baby to stop printing
         stopPrinting = True
 
@@ -356,7 +469,7 @@ Partial Public Class frmMain
                             If ListView7.Items(p).Selected = True Then
                                 ' Each ListView7 row must carry at least 11 subitems in this
                                 ' order: first name, last name, company, address 1, address 2,
-                                ' city, state, zip, phone, fax, email.
+                                ' city, state, zip, email, phone, fax (as reloadPrintEntries fills them).
                                 eml = ListView7.Items(p).SubItems(0).Text.ToString
                                 lsta = ListView7.Items(p).SubItems(1).Text.ToString
                                 ema = ListView7.Items(p).SubItems(2).Text.ToString
@@ -365,9 +478,9 @@ Partial Public Class frmMain
                                 cta = ListView7.Items(p).SubItems(5).Text.ToString
                                 sta = ListView7.Items(p).SubItems(6).Text.ToString
                                 zip = ListView7.Items(p).SubItems(7).Text.ToString
-                                ha = ListView7.Items(p).SubItems(8).Text.ToString
-                                fax = ListView7.Items(p).SubItems(9).Text.ToString
-                                Email = ListView7.Items(p).SubItems(10).Text.ToString
+                                ha = ListView7.Items(p).SubItems(9).Text.ToString
+                                fax = ListView7.Items(p).SubItems(10).Text.ToString
+                                Email = ListView7.Items(p).SubItems(8).Text.ToString
 
                                 pfile = pfile.Replace("<firstname_" & temppl & ">", eml)
                                 pfile = pfile.Replace("<lastname_" & temppl & ">", lsta)
@@ -640,10 +753,585 @@ Partial Public Class frmMain
 
     End Function
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         System.Diagnostics.Process.Start("http://www.ftc.gov/bcp/conline/pubs/buspubs/canspam.htm")
     End Sub
 
+
+    Dim stopSending As Boolean
+    Dim loadedPrint As Long
+
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            ' The serial must verify and the stored machine key must be this computer's, the
+            ' value that frmRegister stores; anything else leaves the demo.
+            If checkSerial("sdbwrsm") = "ok" Then
+                Dim o_clsWmi As New clsWMI()
+                If getmac("macwrsm") <> o_clsWmi.UUID & o_clsWmi.ComputerName Then boolDemo = True
+                o_clsWmi = Nothing
+            End If
+
+            SetUpListView(ListView1, "Campaign", "Created", "Total Sent", "Good", "Bad", "From Name", "From Email")
+            SetUpListView(ListView2, "Mailing List")
+            SetUpListView(ListView3, "Email Template", "Type", "Last Saved")
+            SetUpListView(ListView4, "Email", "First Name", "Last Name")
+            SetUpListView(ListView5, "Email")
+            SetUpListView(ListView6, "Print Template", "Page Size")
+            SetUpListView(ListView7, "First Name", "Last Name", "Company", "Address 1", "Address 2", "City", "State", "Zip", "Email", "Phone", "Fax")
+            ListView4.MultiSelect = True
+            ListView7.MultiSelect = True
+            ListView1.ContextMenu = ContextMenu3
+            DisableViewButtons()
+            DisableButtonsPrint()
+            DisableButtonsPrintL()
+
+            Dim page As TabPage
+            For Each page In TabControl1.TabPages
+                ReloadTab(page.Tag)
+            Next
+        Catch ex As Exception
+            handleError(Me.Name, "frmMain_Load", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub SetUpListView(ByVal lv As ListView, ByVal ParamArray headers() As String)
+        lv.View = View.Details
+        lv.FullRowSelect = True
+        lv.HideSelection = False
+        lv.MultiSelect = False
+        Dim header As String
+        For Each header In headers
+            lv.Columns.Add(header, 100, HorizontalAlignment.Left)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Reloads what the PubReload flags mark as stale for the tab with this Tag. Each loader
+    ''' clears its own flag.
+    ''' </summary>
+    Public Sub ReloadTab(ByVal tabTag As String)
+        Select Case tabTag
+            Case "email"
+                If PubReloadCampaigns Then LoadCampaigns()
+            Case "templates"
+                If PubReloadTemplates Then LoadTemplates()
+            Case "lists"
+                If PubReloadLists Then
+                    LoadLists()
+                ElseIf PubReloadListEntries Then
+                    LoadListEntries()
+                End If
+            Case "send"
+                If PubReloadTemplatesM Then LoadTemplatesM()
+                If PubReloadListsM Then LoadListsM()
+            Case "mailt"
+                If PubReloadPrintTemplates Then LoadPrintTemplates()
+            Case "print"
+                If PubReloadListsMP Then LoadListsForMailP()
+                If PubReloadPrintTemplatesM Then LoadPrintTemplatesM()
+        End Select
+    End Sub
+
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
+        Try
+            ReloadTab(TabControl1.SelectedTab.Tag)
+        Catch ex As Exception
+            handleError(Me.Name, "TabControl1_SelectedIndexChanged", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A dialog that changed data has closed: the tab in view shows the change.
+    ''' </summary>
+    Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        Try
+            ReloadTab(TabControl1.SelectedTab.Tag)
+        Catch ex As Exception
+            handleError(Me.Name, "frmMain_Activated", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub ToolBar2_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar2.ButtonClick
+        Select Case e.Button.Tag
+            Case "newlist"
+                LoadNewListForm()
+            Case "lists"
+                LoadListForm()
+            Case "email"
+                LoadMailForm(0)
+            Case "printm"
+                LoadMailEditor(0)
+            Case "labels"
+                If P_frmLabelPrinterEdit Is Nothing Then P_frmLabelPrinterEdit = New frmLabelPrinterEdit
+                P_frmLabelPrinterEdit.ShowDialog()
+        End Select
+    End Sub
+
+    Public Sub LoadNewListForm()
+        If P_frmNewList Is Nothing Then P_frmNewList = New frmNewList
+        P_frmNewList.ShowDialog()
+        PubReloadListsMP = True
+    End Sub
+
+    Public Sub LoadListForm()
+        If P_frmList Is Nothing Then P_frmList = New frmList
+        P_frmList.ShowDialog()
+    End Sub
+
+    Public Sub LoadMailForm(ByVal tId As Long)
+        If P_MailForm Is Nothing Then P_MailForm = New frmMailForm
+        P_MailForm.templateId = tId
+        P_MailForm.ShowDialog()
+    End Sub
+
+    Public Sub disablePages()
+        Dim i As Integer
+        For i = 0 To TabControl1.TabPages.Count - 1
+            If i <> 4 Then TabControl1.TabPages.Item(i).Enabled = False
+        Next
+    End Sub
+
+    Public Sub EnablePages()
+        Dim i As Integer
+        For i = 0 To TabControl1.TabPages.Count - 1
+            TabControl1.TabPages.Item(i).Enabled = True
+        Next
+    End Sub
+
+    Private Sub ListView_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListView1.ColumnClick, ListView2.ColumnClick, ListView3.ColumnClick, ListView4.ColumnClick, ListView5.ColumnClick, ListView6.ColumnClick, ListView7.ColumnClick
+        CType(sender, ListView).ListViewItemSorter = New SortOrder(e.Column)
+    End Sub
+
+#Region "Email Campaigns"
+
+    Public Sub LoadCampaigns()
+        Try
+            ListView1.Items.Clear()
+            Dim dv As DataView = returnDataView("SELECT campaign_id, campaignname, created, totalsent, good, bad, fromname, fromemail FROM tbl_campaigns ORDER BY campaign_id DESC;", conStr)
+            Dim i, j As Integer
+            For i = 0 To dv.Count - 1
+                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
+                item.Tag = dv.Item(i).Item(0)
+                For j = 2 To 7
+                    item.SubItems.Add(dv.Item(i).Item(j).ToString & "")
+                Next
+                ListView1.Items.Add(item)
+            Next
+            PubReloadCampaigns = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadCampaigns", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub MenuItem10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
+        Try
+            If ListView1.SelectedItems.Count > 0 Then
+                If MsgBox("Do you want to delete this campaign?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                    executeQuery("DELETE FROM tbl_campaigns WHERE campaign_id=?;", conStr, getLongValue(ListView1.SelectedItems(0).Tag))
+                    LoadCampaigns()
+                End If
+            End If
+        Catch ex As Exception
+            handleError(Me.Name, "MenuItem10_Click", ex.Message)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Mailing Lists"
+
+    Public Sub LoadLists()
+        Try
+            ListView2.Items.Clear()
+            ListView4.Items.Clear()
+            lblListName.Text = ""
+            lblListName.Tag = Nothing
+            DisableViewButtons()
+            Dim dv As DataView = returnDataView("SELECT list_id, ListName FROM tbl_lists ORDER BY ListName;", conStr)
+            Dim i As Integer
+            For i = 0 To dv.Count - 1
+                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
+                item.Tag = dv.Item(i).Item(0)
+                ListView2.Items.Add(item)
+            Next
+            PubReloadLists = False
+            PubReloadListEntries = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadLists", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the entries of the list named in lblListName (its Tag holds the list_id).
+    ''' </summary>
+    Public Sub LoadListEntries()
+        Try
+            ListView4.Items.Clear()
+            DisableViewButtons()
+            Dim dv As DataView = returnDataView("SELECT entry_id, email, FirstName, LastName FROM tbl_ListEntries WHERE list_id=? ORDER BY email;", conStr, getLongValue(lblListName.Tag & ""))
+            Dim i As Integer
+            For i = 0 To dv.Count - 1
+                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
+                item.Tag = dv.Item(i).Item(0)
+                item.SubItems.Add(dv.Item(i).Item(2).ToString & "")
+                item.SubItems.Add(dv.Item(i).Item(3).ToString & "")
+                ListView4.Items.Add(item)
+            Next
+            If dv.Count > 0 Then enableViewButtons()
+            PubReloadListEntries = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadListEntries", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub ListView2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView2.SelectedIndexChanged
+        If ListView2.SelectedItems.Count > 0 Then
+            lblListName.Text = ListView2.SelectedItems(0).Text
+            lblListName.Tag = ListView2.SelectedItems(0).Tag
+            ListView2.ContextMenu = ContextMenu2
+            LoadListEntries()
+        Else
+            ListView2.ContextMenu = Nothing
+        End If
+    End Sub
+
+    Public Sub DisableViewButtons()
+        btnEditRecord.Enabled = False
+        btnDeleteRecord.Enabled = False
+    End Sub
+
+    Public Sub enableViewButtons()
+        btnEditRecord.Enabled = True
+        btnDeleteRecord.Enabled = True
+    End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        If ListView2.SelectedItems.Count > 0 Then
+            If P_frmEditList Is Nothing Then P_frmEditList = New frmEditList
+            P_frmEditList.mlist_id = getLongValue(ListView2.SelectedItems(0).Tag)
+            P_frmEditList.ShowDialog()
+            PubReloadListsMP = True
+        End If
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        Try
+            If ListView2.SelectedItems.Count > 0 Then
+                If MsgBox("Caution! This action will delete the Mailing List and all its entries. Do you want to continue?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                    Dim listId As Long = getLongValue(ListView2.SelectedItems(0).Tag)
+                    executeQuery("DELETE FROM tbl_ListEntries WHERE list_id=?;", conStr, listId)
+                    executeQuery("DELETE FROM tbl_lists WHERE list_id=?;", conStr, listId)
+                    PubReloadListsM = True
+                    PubReloadListsMP = True
+                    LoadLists()
+                End If
+            End If
+        Catch ex As Exception
+            handleError(Me.Name, "MenuItem2_Click", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub btnAddRecord_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddRecord.Click
+        If getLongValue(lblListName.Tag & "") = 0 Then
+            MsgBox("Please select a mailing list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            Exit Sub
+        End If
+        LoadRecordForm(0)
+    End Sub
+
+    Private Sub btnEditRecord_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditRecord.Click, ListView4.DoubleClick
+        If ListView4.SelectedItems.Count > 0 Then
+            LoadRecordForm(getLongValue(ListView4.SelectedItems(0).Tag))
+        End If
+    End Sub
+
+    Public Sub LoadRecordForm(ByVal entryId As Long)
+        If P_frmRecords Is Nothing Then P_frmRecords = New frmRecords
+        P_frmRecords.list_id = getLongValue(lblListName.Tag & "")
+        P_frmRecords.entry_id = entryId
+        P_frmRecords.ShowDialog()
+    End Sub
+
+    Private Sub btnDeleteRecord_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteRecord.Click
+        Try
+            If ListView4.SelectedItems.Count > 0 Then
+                If MsgBox("Do you want to delete the selected entries?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                    Dim item As ListViewItem
+                    For Each item In ListView4.SelectedItems
+                        executeQuery("DELETE FROM tbl_ListEntries WHERE entry_id=?;", conStr, getLongValue(item.Tag))
+                    Next
+                    LoadListEntries()
+                End If
+            End If
+        Catch ex As Exception
+            handleError(Me.Name, "btnDeleteRecord_Click", ex.Message)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Email Templates"
+
+    Public Sub LoadTemplates()
+        Try
+            ListView3.Items.Clear()
+            Dim dv As DataView = returnDataView("SELECT template_id, templateName, templateType, lastsaved FROM tbl_Templates WHERE deleted=0 ORDER BY templateName;", conStr)
+            Dim i As Integer
+            For i = 0 To dv.Count - 1
+                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
+                item.Tag = dv.Item(i).Item(0)
+                item.SubItems.Add(IIf(getIntegerValue(dv.Item(i).Item(2).ToString) = 1, "HTML", "Plain Text"))
+                item.SubItems.Add(dv.Item(i).Item(3).ToString & "")
+                ListView3.Items.Add(item)
+            Next
+            PubReloadTemplates = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadTemplates", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Previews the selected template in AxWebBrowser1: its HTML, or its plain text for a
+    ''' plain-text template.
+    ''' </summary>
+    Private Sub ListView3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView3.SelectedIndexChanged
+        Try
+            If ListView3.SelectedItems.Count > 0 Then
+                ListView3.ContextMenu = ContextMenu1
+                Dim dv As DataView = returnDataView("SELECT templateType, HTML, PlainText FROM tbl_Templates WHERE template_id=?;", conStr, getLongValue(ListView3.SelectedItems(0).Tag))
+                If dv.Count > 0 Then
+                    Dim isHtml As Boolean = getIntegerValue(dv.Item(0).Item(0).ToString) = 1
+                    Dim preview As String = Path.Combine(Path.GetTempPath(), "smartmail_preview" & IIf(isHtml, ".html", ".txt"))
+                    File.WriteAllText(preview, ByteArrayToString(dv.Item(0).Item(IIf(isHtml, 1, 2))))
+                    AxWebBrowser1.Navigate(preview)
+                End If
+            Else
+                ListView3.ContextMenu = Nothing
+            End If
+        Catch ex As Exception
+            handleError(Me.Name, "ListView3_SelectedIndexChanged", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub MenuBtnEditMail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBtnEditMail.Click, ListView3.DoubleClick
+        If ListView3.SelectedItems.Count > 0 Then
+            LoadMailForm(getLongValue(ListView3.SelectedItems(0).Tag))
+        End If
+    End Sub
+
+    Private Sub MenuItem16_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem16.Click
+        Try
+            If ListView3.SelectedItems.Count > 0 Then
+                If MsgBox("Caution! This action will delete the Email Template. Do you want to continue?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                    executeQuery("UPDATE tbl_Templates SET deleted=1 WHERE template_id=?;", conStr, getLongValue(ListView3.SelectedItems(0).Tag))
+                    PubReloadTemplatesM = True
+                    LoadTemplates()
+                End If
+            End If
+        Catch ex As Exception
+            handleError(Me.Name, "MenuItem16_Click", ex.Message)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Print Templates"
+
+    Public Sub LoadPrintTemplates()
+        Try
+            ListView6.Items.Clear()
+            Dim dv As DataView = returnDataView("SELECT template_id, templatename, ls FROM tbl_templatesMail ORDER BY templatename;", conStr)
+            Dim i As Integer
+            For i = 0 To dv.Count - 1
+                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
+                item.Tag = dv.Item(i).Item(0)
+                item.SubItems.Add(dv.Item(i).Item(2).ToString.Replace("|", " x "))
+                ListView6.Items.Add(item)
+            Next
+            loadedPrint = 0
+            PubReloadPrintTemplates = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadPrintTemplates", ex.Message)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Send Email"
+
+    Public Sub LoadTemplatesM()
+        Try
+            cmbTemplates.Items.Clear()
+            cmbTemplates.Items.Add("Select an email template")
+            Dim dv As DataView = returnDataView("SELECT templateName FROM tbl_Templates WHERE deleted=0 ORDER BY templateName;", conStr)
+            Dim i As Integer
+            For i = 0 To dv.Count - 1
+                cmbTemplates.Items.Add(dv.Item(i).Item(0).ToString)
+            Next
+            cmbTemplates.SelectedIndex = 0
+            PubReloadTemplatesM = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadTemplatesM", ex.Message)
+        End Try
+    End Sub
+
+    Public Sub LoadListsM()
+        Try
+            cmbMailingList.Items.Clear()
+            cmbMailingList.Items.Add("Select a mailing list")
+            Dim dv As DataView = returnDataView("SELECT ListName FROM tbl_lists ORDER BY ListName;", conStr)
+            Dim i As Integer
+            For i = 0 To dv.Count - 1
+                cmbMailingList.Items.Add(dv.Item(i).Item(0).ToString)
+            Next
+            cmbMailingList.SelectedIndex = 0
+            PubReloadListsM = False
+        Catch ex As Exception
+            handleError(Me.Name, "LoadListsM", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Checks the fields a send needs, with a message for the first one missing, and returns the
+    ''' server to send through, or "" when a field is missing.
+    ''' </summary>
+    Private Function CheckSendFields(ByVal needList As Boolean) As String
+        Dim message As String = ""
+        Dim server As String = IIf(rbtMethod2.Checked, txtMailServer.Text.Trim, txtIP.Text.Trim)
+        If txtCampaignName.Text.Trim = "" Then
+            message = "Please enter the campaign subject!"
+        ElseIf cmbTemplates.SelectedIndex < 1 Then
+            message = "Please select an email template!"
+        ElseIf needList And cmbMailingList.SelectedIndex < 1 Then
+            message = "Please select a mailing list!"
+        ElseIf txtCompanyName.Text.Trim = "" Then
+            message = "Please enter the sender's name or company!"
+        ElseIf Not IsValidEmail(txtFromEmail.Text.Trim) Then
+            message = "Please enter a valid sender email address!"
+        ElseIf Not needList And Not IsValidEmail(txtTestEmail.Text.Trim) Then
+            message = "Please enter a valid test email address!"
+        ElseIf server = "" Then
+            message = IIf(rbtMethod2.Checked, "Please enter the mail relay server!", "Please enter the sender domain name!")
+        End If
+        If message <> "" Then
+            MsgBox(message, MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            Return ""
+        End If
+        Return server
+    End Function
+
+    ''' <summary>
+    ''' Reads the template chosen in cmbTemplates: its type, HTML and plain text.
+    ''' </summary>
+    Private Sub LoadSendTemplate(ByRef mailType As Integer, ByRef html As String, ByRef plainText As String)
+        Dim tv As DataView = returnDataView("SELECT templateType, HTML, PlainText FROM tbl_Templates WHERE templateName=? AND deleted=0;", conStr, cmbTemplates.Text)
+        mailType = getIntegerValue(tv.Item(0).Item(0).ToString)
+        html = ByteArrayToString(tv.Item(0).Item(1))
+        plainText = ByteArrayToString(tv.Item(0).Item(2))
+    End Sub
+
+    Private Sub btnSendAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSendAll.Click
+        Try
+            Dim server As String = CheckSendFields(True)
+            If server = "" Then Exit Sub
+            Dim dv As DataView = returnDataView("SELECT e.FirstName, e.LastName, e.email, e.Company, e.Address1, e.Address2, e.City, e.State, e.Zip, e.Phone, e.Fax, e.entry_id FROM tbl_ListEntries e, tbl_lists l WHERE e.list_id=l.list_id AND l.ListName=?;", conStr, cmbMailingList.Text)
+            If dv.Count < 1 Then
+                MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                Exit Sub
+            End If
+            Dim mailType As Integer, html, plainText As String
+            LoadSendTemplate(mailType, html, plainText)
+            ' SendEmailsComplete turns back on what is turned off here.
+            stopSending = False
+            ListView5.Items.Clear()
+            GroupBox1.Enabled = False
+            GroupM1.Enabled = False
+            GroupM2.Enabled = False
+            ToolBar2.Enabled = False
+            MenuItem3.Enabled = False
+            GroupBox4.Visible = True
+            Me.Cursor = Cursors.WaitCursor
+            PubReloadCampaigns = True
+            Dim o_SendDelegate As New SendEmailsDelegate(AddressOf SendEmails)
+            o_SendDelegate.BeginInvoke(dv, txtCompanyName.Text.Trim, txtFromEmail.Text.Trim, txtCampaignName.Text.Trim, mailType, plainText, html, server, 0, 0, New AsyncCallback(AddressOf SendEmailsComplete), Nothing)
+        Catch ex As Exception
+            handleError(Me.Name, "btnSendAll_Click", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sends the template to the test address alone, its placeholders left empty, and waits for it.
+    ''' </summary>
+    Private Sub btnSendTest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSendTest.Click
+        Try
+            Dim server As String = CheckSendFields(False)
+            If server = "" Then Exit Sub
+            Dim mailType As Integer, html, plainText As String
+            LoadSendTemplate(mailType, html, plainText)
+            Dim dt As New DataTable
+            Dim i As Integer
+            For i = 0 To 11
+                dt.Columns.Add()
+            Next
+            dt.Rows.Add(New Object() {"", "", txtTestEmail.Text.Trim, "", "", "", "", "", "", "", "", "0"})
+            Dim good, bad As Integer
+            stopSending = False
+            Me.Cursor = Cursors.WaitCursor
+            SendEmails(dt.DefaultView, txtCompanyName.Text.Trim, txtFromEmail.Text.Trim, txtCampaignName.Text.Trim, mailType, plainText, html, server, good, bad)
+            Me.Cursor = Cursors.Arrow
+            If good = 1 Then
+                MsgBox("The test message was sent to " & txtTestEmail.Text.Trim & ".", MsgBoxStyle.Information, "Smart Mailer 1.0")
+            Else
+                MsgBox("The test message could not be sent to " & txtTestEmail.Text.Trim & ".", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            End If
+        Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
+            handleError(Me.Name, "btnSendTest_Click", ex.Message)
+        End Try
+    End Sub
+
+    Public Function rot13(ByVal text As String) As String
+        Dim sb As New System.Text.StringBuilder
+        Dim c As Char
+        For Each c In text
+            If Char.IsLetter(c) And AscW(c) < 128 Then
+                Dim first As Integer = IIf(Char.IsUpper(c), AscW("A"c), AscW("a"c))
+                sb.Append(ChrW((AscW(c) - first + 13) Mod 26 + first))
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
+    Private Sub btnGetIp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGetIp.Click
+        Try
+            txtIP.Text = LocalAddress().ToString
+        Catch ex As Exception
+            handleError(Me.Name, "btnGetIp_Click", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Try
+            txtIP.Text = System.Net.Dns.GetHostEntry(LocalAddress()).HostName
+        Catch ex As Exception
+            handleError(Me.Name, "Button2_Click", ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' This computer's first IPv4 address.
+    ''' </summary>
+    Private Function LocalAddress() As System.Net.IPAddress
+        Dim address As System.Net.IPAddress
+        For Each address In System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName()).AddressList
+            If address.AddressFamily = System.Net.Sockets.AddressFamily.InterNetwork Then Return address
+        Next
+        Return System.Net.IPAddress.Loopback
+    End Function
+
+#End Region
 
     ''' <summary>
     ''' Compares ListViewItems by the text of one subitem column using String.CompareTo. That is

@@ -6,6 +6,10 @@ Imports System.Text.RegularExpressions
 
 Module mainmodule
 
+    Public Sub Main()
+        Application.Run(New frmMain)
+    End Sub
+
     'the mainform variable will host an instance of frmMain
     Public P_MailForm As frmMailForm, P_SaveAs As frmSaveAs, P_frmList As frmList, P_frmRecords As frmRecords
     Public P_frmEditList As frmEditList, P_frmNewList As frmNewList, P_frmAbout As frmAbout
@@ -173,6 +177,53 @@ Module mainmodule
         'Return the default view to the calling routine
         Return myDataView
 
+    End Function
+
+    ''' <summary>
+    ''' Like executeQuery, with the ? placeholders of strSql bound in order to values.
+    ''' </summary>
+    Public Function executeQuery(ByVal strSql As String, ByVal conStrDB As String, ByVal ParamArray values() As Object) As String
+        Try
+            Dim con As New OleDbConnection(conStrDB)
+            con.Open()
+            CommandWithParameters(strSql, con, values).ExecuteNonQuery()
+            con.Close()
+            Return "ok"
+        Catch ex As Exception
+            handleError("Module", "executeQuery", ex.Message)
+            Return ""
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Like returnDataView, with the ? placeholders of strSql bound in order to values.
+    ''' </summary>
+    Public Function returnDataView(ByVal strSql As String, ByVal conStrDB As String, ByVal ParamArray values() As Object) As DataView
+        Try
+            Dim con As New OleDbConnection(conStrDB)
+            Dim ds As New DataSet
+            Dim adp As New OleDbDataAdapter(CommandWithParameters(strSql, con, values))
+            adp.Fill(ds)
+            con.Close()
+            Return ds.Tables(0).DefaultView
+        Catch ex As Exception
+            handleError("Module", "returnDataView", ex.Message)
+            Return Nothing
+        End Try
+    End Function
+
+    Private Function CommandWithParameters(ByVal strSql As String, ByVal con As OleDbConnection, ByVal values() As Object) As OleDbCommand
+        Dim cmd As New OleDbCommand(strSql, con)
+        Dim i As Integer
+        For i = 0 To values.Length - 1
+            Dim valueType As OleDbType = OleDbType.VarWChar
+            If TypeOf values(i) Is Byte() Then valueType = OleDbType.Binary
+            If TypeOf values(i) Is Integer Or TypeOf values(i) Is Long Then valueType = OleDbType.Integer
+            Dim param As New OleDbParameter("p" & i, valueType)
+            param.Value = values(i)
+            cmd.Parameters.Add(param)
+        Next
+        Return cmd
     End Function
 
     ''' <summary>

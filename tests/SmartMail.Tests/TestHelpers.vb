@@ -1,0 +1,63 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Gives each test a fresh copy of the built database, and answers the message boxes a test
+''' triggers, keeping their texts.
+''' </summary>
+Public Class TestHelpers
+
+    Public Shared ReadOnly Property BinFolder() As String
+        Get
+            Return Path.GetDirectoryName(GetType(TestHelpers).Assembly.Location)
+        End Get
+    End Property
+
+    Public Shared Sub FreshDatabase()
+        Dim copy As String = Path.Combine(Path.GetTempPath(), "smartmail_test_" & Guid.NewGuid().ToString("N") & ".mdb")
+        File.Copy(Path.Combine(BinFolder, "desktopmailer.mdb"), copy)
+        mainmodule.conStr = "Provider=Microsoft.JET.OLEDB.4.0;data source=" & copy
+        mainmodule.boolDemo = True
+        PubReloadCampaigns = True : PubReloadLists = True : PubReloadListsM = True : PubReloadTemplates = True
+        PubReloadTemplatesM = True : PubReloadPrintTemplates = True : PubReloadPrintTemplatesM = True : PubReloadListsMP = True
+    End Sub
+
+    Public Shared Function Rows(ByVal sql As String) As DataView
+        Return returnDataView(sql, conStr)
+    End Function
+
+End Class
+
+''' <summary>
+''' While it lives, every message box (and any other modal form that is not excepted) is closed
+''' with Answer as its result; Texts keeps what each box said.
+''' </summary>
+Public Class DialogAnswerer
+    Implements IDisposable
+
+    Public Answer As DialogResult
+    Public ReadOnly Texts As New List(Of String)
+    Private WithEvents m_timer As New Timer
+
+    Public Sub New(Optional ByVal answer As DialogResult = DialogResult.OK)
+        Me.Answer = answer
+        m_timer.Interval = 30
+        m_timer.Start()
+    End Sub
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_timer.Tick
+        Dim form As Form
+        For Each form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+            If form.GetType().Name = "MessageBoxForm" AndAlso form.Visible Then
+                Dim textField = form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Texts.Add(If(textField Is Nothing, form.Text, CStr(textField.GetValue(form))))
+                form.DialogResult = Answer
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_timer.Stop()
+        m_timer.Dispose()
+    End Sub
+
+End Class
