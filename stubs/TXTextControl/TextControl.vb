@@ -67,7 +67,7 @@ Namespace TXTextControl
             End Set
         End Property
 
-        Public Property ZoomFactor() As Integer
+        Public Shadows Property ZoomFactor() As Integer
             Get
                 Return m_zoom
             End Get
