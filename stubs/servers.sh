@@ -9,7 +9,7 @@
 # Each is started only when it is not running yet.
 set -u
 maildir=${SMARTMAIL_MAILDIR:-/tmp/smartmail-mail}
-mkdir -p "$maildir"
+mkdir -p "$maildir/tmp" "$maildir/new" "$maildir/cur"
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/25) 2>/dev/null; then
   nohup /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox "$maildir" >/tmp/smartmail-smtp.log 2>&1 &

@@ -8,6 +8,7 @@ bash stubs/servers.sh
 export MONO_IOMAP=all SMARTMAIL_DNS_SERVER=127.0.0.1 WINDIR="$(mktemp -d)"
 runner=$(find ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48 -name xunit.console.exe)
 cd bin
+rm -f test-results.xml
 status=0
 xvfb-run -a mono "$runner" SmartMail.Tests.dll -noshadow -xml test-results.xml || status=$?
 python3 - <<'PY'

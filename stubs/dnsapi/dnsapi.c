@@ -40,7 +40,10 @@ int DnsQuery_W(const uint16_t *name, int16_t type, int32_t options, void *server
 
     *results = NULL;
     if (type != DNS_TYPE_MX) return DNS_INFO_NO_RECORDS;
-    for (i = 0; name[i] && i < sizeof host - 1; i++) host[i] = (char)name[i];
+    /* Mono on Linux hands the name over as UTF-8 although it is declared Unicode; UTF-16 is taken too. */
+    const unsigned char *bytes = (const unsigned char *)name;
+    int wide = bytes[0] && !bytes[1];
+    for (i = 0; (wide ? name[i] : bytes[i]) && i < sizeof host - 1; i++) host[i] = wide ? (char)name[i] : (char)bytes[i];
     host[i] = 0;
 
     res_init();
