@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Gives each test a fresh copy of the built database, and answers the message boxes a test
+''' Gives each test a fresh database made from the schema, and answers the message boxes a test
 ''' triggers, keeping their texts.
 ''' </summary>
 Public Class TestHelpers
@@ -14,8 +14,14 @@ Public Class TestHelpers
 
     Public Shared Sub FreshDatabase()
         Dim copy As String = Path.Combine(Path.GetTempPath(), "smartmail_test_" & Guid.NewGuid().ToString("N") & ".mdb")
-        File.Copy(Path.Combine(BinFolder, "desktopmailer.mdb"), copy)
+        File.Create(copy).Close()
         mainmodule.conStr = "Provider=Microsoft.JET.OLEDB.4.0;data source=" & copy
+        ' The schema the build reads into desktopmailer.mdb, statement by statement.
+        Dim schema As String = String.Join(vbLf, File.ReadAllLines(Path.Combine(BinFolder, "desktopmailer.sql")).Where(Function(l) Not l.StartsWith("--")))
+        Dim statement As String
+        For Each statement In schema.Split(";"c).Where(Function(st) st.Trim <> "")
+            executeQuery(statement, conStr)
+        Next
         mainmodule.boolDemo = True
         PubReloadCampaigns = True : PubReloadLists = True : PubReloadListsM = True : PubReloadTemplates = True
         PubReloadTemplatesM = True : PubReloadPrintTemplates = True : PubReloadPrintTemplatesM = True : PubReloadListsMP = True
