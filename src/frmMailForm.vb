@@ -55,6 +55,9 @@ Public Class frmMailForm
         P_MailForm = Me
         If P_SaveAs Is Nothing Then P_SaveAs = New frmSaveAs
         P_SaveAs.ShowDialog()
+        ' frmSaveAs closes this form after a save; Mono leaves a modal form open when that
+        ' happens from a dialog on top of it, so it is closed again here.
+        If P_MailForm Is Nothing Then Me.Close()
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

@@ -472,6 +472,7 @@ Partial Public Class frmMain
             P_frmEditTemplates.templateId = tId
             P_frmEditTemplates.ShowDialog()
         End If
+        ReloadSelectedTab()
     End Sub
 
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click

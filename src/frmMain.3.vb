@@ -841,14 +841,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' A dialog that changed data has closed: the tab in view shows the change.
+    ''' A dialog that may have changed data has closed: the tab in view shows the change.
     ''' </summary>
-    Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        Try
-            ReloadTab(TabControl1.SelectedTab.Tag)
-        Catch ex As Exception
-            handleError(Me.Name, "frmMain_Activated", ex.Message)
-        End Try
+    Public Sub ReloadSelectedTab()
+        ReloadTab(TabControl1.SelectedTab.Tag)
     End Sub
 
     Private Sub ToolBar2_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar2.ButtonClick
@@ -864,6 +860,7 @@ Partial Public Class frmMain
             Case "labels"
                 If P_frmLabelPrinterEdit Is Nothing Then P_frmLabelPrinterEdit = New frmLabelPrinterEdit
                 P_frmLabelPrinterEdit.ShowDialog()
+                ReloadSelectedTab()
         End Select
     End Sub
 
@@ -871,17 +868,20 @@ Partial Public Class frmMain
         If P_frmNewList Is Nothing Then P_frmNewList = New frmNewList
         P_frmNewList.ShowDialog()
         PubReloadListsMP = True
+        ReloadSelectedTab()
     End Sub
 
     Public Sub LoadListForm()
         If P_frmList Is Nothing Then P_frmList = New frmList
         P_frmList.ShowDialog()
+        ReloadSelectedTab()
     End Sub
 
     Public Sub LoadMailForm(ByVal tId As Long)
         If P_MailForm Is Nothing Then P_MailForm = New frmMailForm
         P_MailForm.templateId = tId
         P_MailForm.ShowDialog()
+        ReloadSelectedTab()
     End Sub
 
     Public Sub disablePages()
@@ -1011,6 +1011,7 @@ Partial Public Class frmMain
             P_frmEditList.mlist_id = getLongValue(ListView2.SelectedItems(0).Tag)
             P_frmEditList.ShowDialog()
             PubReloadListsMP = True
+            ReloadSelectedTab()
         End If
     End Sub
 
@@ -1050,6 +1051,7 @@ Partial Public Class frmMain
         P_frmRecords.list_id = getLongValue(lblListName.Tag & "")
         P_frmRecords.entry_id = entryId
         P_frmRecords.ShowDialog()
+        ReloadSelectedTab()
     End Sub
 
     Private Sub btnDeleteRecord_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteRecord.Click
