@@ -7,14 +7,7 @@ Public Class frmList
 
     Private Sub frmList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            cmbLists.Items.Clear()
-            cmbLists.Items.Add("Existing Lists")
-            Dim dv As DataView = returnDataView("SELECT ListName FROM tbl_lists ORDER BY ListName;", conStr)
-            Dim i As Integer
-            For i = 0 To dv.Count - 1
-                cmbLists.Items.Add(dv.Item(i).Item(0).ToString)
-            Next
-            cmbLists.SelectedIndex = 0
+            FillCombo(cmbLists, "Existing Lists", "SELECT ListName FROM tbl_lists ORDER BY ListName;")
             lblResult.Text = ""
         Catch ex As Exception
             handleError(Me.Name, "frmList_Load", ex.Message)

@@ -1163,14 +1163,7 @@ Partial Public Class frmMain
 
     Public Sub LoadTemplatesM()
         Try
-            cmbTemplates.Items.Clear()
-            cmbTemplates.Items.Add("Select an email template")
-            Dim dv As DataView = returnDataView("SELECT templateName FROM tbl_Templates WHERE deleted=0 ORDER BY templateName;", conStr)
-            Dim i As Integer
-            For i = 0 To dv.Count - 1
-                cmbTemplates.Items.Add(dv.Item(i).Item(0).ToString)
-            Next
-            cmbTemplates.SelectedIndex = 0
+            FillCombo(cmbTemplates, "Select an email template", "SELECT templateName FROM tbl_Templates WHERE deleted=0 ORDER BY templateName;")
             PubReloadTemplatesM = False
         Catch ex As Exception
             handleError(Me.Name, "LoadTemplatesM", ex.Message)
@@ -1179,14 +1172,7 @@ Partial Public Class frmMain
 
     Public Sub LoadListsM()
         Try
-            cmbMailingList.Items.Clear()
-            cmbMailingList.Items.Add("Select a mailing list")
-            Dim dv As DataView = returnDataView("SELECT ListName FROM tbl_lists ORDER BY ListName;", conStr)
-            Dim i As Integer
-            For i = 0 To dv.Count - 1
-                cmbMailingList.Items.Add(dv.Item(i).Item(0).ToString)
-            Next
-            cmbMailingList.SelectedIndex = 0
+            FillCombo(cmbMailingList, "Select a mailing list", "SELECT ListName FROM tbl_lists ORDER BY ListName;")
             PubReloadListsM = False
         Catch ex As Exception
             handleError(Me.Name, "LoadListsM", ex.Message)

@@ -212,6 +212,21 @@ Module mainmodule
         End Try
     End Function
 
+    ''' <summary>
+    ''' Fills combo with a prompt at index 0 and then the first column of strSql, and selects the
+    ''' prompt.
+    ''' </summary>
+    Public Sub FillCombo(ByVal combo As ComboBox, ByVal prompt As String, ByVal strSql As String)
+        combo.Items.Clear()
+        combo.Items.Add(prompt)
+        Dim dv As DataView = returnDataView(strSql, conStr)
+        Dim i As Integer
+        For i = 0 To dv.Count - 1
+            combo.Items.Add(dv.Item(i).Item(0).ToString)
+        Next
+        combo.SelectedIndex = 0
+    End Sub
+
     Private Function CommandWithParameters(ByVal strSql As String, ByVal con As OleDbConnection, ByVal values() As Object) As OleDbCommand
         Dim cmd As New OleDbCommand(strSql, con)
         Dim i As Integer
