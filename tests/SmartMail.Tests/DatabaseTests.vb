@@ -11,7 +11,8 @@ Public Class DatabaseTests
         Assert.Equal(2, dv.Count)
         Assert.Equal("Bob", dv(1)(0))
         Assert.Equal(2, returnDataSet("SELECT * FROM tbl_ListEntries;", conStr).Tables(0).Rows.Count)
-        Assert.Equal("1", returnSingleRecord("SELECT top 1 entry_id FROM tbl_ListEntries ORDER BY entry_id;", conStr))
+        Assert.Equal(1, returnDataView("SELECT top 1 entry_id FROM tbl_ListEntries ORDER BY entry_id DESC;", conStr).Count)
+        Assert.Equal("2", returnSingleRecord("SELECT top 1 entry_id FROM tbl_ListEntries ORDER BY entry_id DESC;", conStr))
         Assert.Equal("", returnSingleRecord("SELECT list_id FROM tbl_lists WHERE ListName='nobody';", conStr))
     End Sub
 
