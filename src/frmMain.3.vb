@@ -243,7 +243,11 @@ Partial Public Class frmMain
         Application.Exit()
     End Sub
     Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
-        System.Diagnostics.Process.Start("http://www.vendor.example/software/smartmailer/help/")
+        Try
+            System.Diagnostics.Process.Start("http://www.vendor.example/software/smartmailer/help/")
+        Catch ex As Exception
+            handleError(Me.Name, "MenuItem4_Click", ex.Message)
+        End Try
 
     End Sub
     Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
@@ -754,7 +758,11 @@ Partial Public Class frmMain
     End Function
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        System.Diagnostics.Process.Start("http://www.ftc.gov/bcp/conline/pubs/buspubs/canspam.htm")
+        Try
+            System.Diagnostics.Process.Start("http://www.ftc.gov/bcp/conline/pubs/buspubs/canspam.htm")
+        Catch ex As Exception
+            handleError(Me.Name, "LinkLabel1_LinkClicked", ex.Message)
+        End Try
     End Sub
 
 
