@@ -1,6 +1,6 @@
 Public Class frmAbout
 
-    Private Sub frmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load, MyBase.Activated
+    Private Sub frmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblName.Text = P_ApplicationName
         If boolDemo Then
             lblLicence.Text = "This copy runs as the demo version."
