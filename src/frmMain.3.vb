@@ -842,7 +842,7 @@ Partial Public Class frmMain
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         Try
-            ReloadTab(TabControl1.SelectedTab.Tag)
+            ReloadSelectedTab()
         Catch ex As Exception
             handleError(Me.Name, "TabControl1_SelectedIndexChanged", ex.Message)
         End Try
