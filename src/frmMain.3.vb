@@ -802,6 +802,23 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Shows the rows of dv in lv: the first column is each item's Tag (its id), the second its
+    ''' text and the others its subitems.
+    ''' </summary>
+    Private Sub FillListView(ByVal lv As ListView, ByVal dv As DataView)
+        lv.Items.Clear()
+        Dim i, j As Integer
+        For i = 0 To dv.Count - 1
+            Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
+            item.Tag = dv.Item(i).Item(0)
+            For j = 2 To dv.Table.Columns.Count - 1
+                item.SubItems.Add(dv.Item(i).Item(j).ToString & "")
+            Next
+            lv.Items.Add(item)
+        Next
+    End Sub
+
     Private Sub SetUpListView(ByVal lv As ListView, ByVal ParamArray headers() As String)
         lv.View = View.Details
         lv.FullRowSelect = True
@@ -914,17 +931,7 @@ Partial Public Class frmMain
 
     Public Sub LoadCampaigns()
         Try
-            ListView1.Items.Clear()
-            Dim dv As DataView = returnDataView("SELECT campaign_id, campaignname, created, totalsent, good, bad, fromname, fromemail FROM tbl_campaigns ORDER BY campaign_id DESC;", conStr)
-            Dim i, j As Integer
-            For i = 0 To dv.Count - 1
-                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
-                item.Tag = dv.Item(i).Item(0)
-                For j = 2 To 7
-                    item.SubItems.Add(dv.Item(i).Item(j).ToString & "")
-                Next
-                ListView1.Items.Add(item)
-            Next
+            FillListView(ListView1, returnDataView("SELECT campaign_id, campaignname, created, totalsent, good, bad, fromname, fromemail FROM tbl_campaigns ORDER BY campaign_id DESC;", conStr))
             PubReloadCampaigns = False
         Catch ex As Exception
             handleError(Me.Name, "LoadCampaigns", ex.Message)
@@ -950,18 +957,11 @@ Partial Public Class frmMain
 
     Public Sub LoadLists()
         Try
-            ListView2.Items.Clear()
             ListView4.Items.Clear()
             lblListName.Text = ""
             lblListName.Tag = Nothing
             DisableViewButtons()
-            Dim dv As DataView = returnDataView("SELECT list_id, ListName FROM tbl_lists ORDER BY ListName;", conStr)
-            Dim i As Integer
-            For i = 0 To dv.Count - 1
-                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
-                item.Tag = dv.Item(i).Item(0)
-                ListView2.Items.Add(item)
-            Next
+            FillListView(ListView2, returnDataView("SELECT list_id, ListName FROM tbl_lists ORDER BY ListName;", conStr))
             PubReloadLists = False
             PubReloadListEntries = False
         Catch ex As Exception
@@ -974,18 +974,9 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub LoadListEntries()
         Try
-            ListView4.Items.Clear()
             DisableViewButtons()
-            Dim dv As DataView = returnDataView("SELECT entry_id, email, FirstName, LastName FROM tbl_ListEntries WHERE list_id=? ORDER BY email;", conStr, getLongValue(lblListName.Tag & ""))
-            Dim i As Integer
-            For i = 0 To dv.Count - 1
-                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
-                item.Tag = dv.Item(i).Item(0)
-                item.SubItems.Add(dv.Item(i).Item(2).ToString & "")
-                item.SubItems.Add(dv.Item(i).Item(3).ToString & "")
-                ListView4.Items.Add(item)
-            Next
-            If dv.Count > 0 Then enableViewButtons()
+            FillListView(ListView4, returnDataView("SELECT entry_id, email, FirstName, LastName FROM tbl_ListEntries WHERE list_id=? ORDER BY email;", conStr, getLongValue(lblListName.Tag & "")))
+            If ListView4.Items.Count > 0 Then enableViewButtons()
             PubReloadListEntries = False
         Catch ex As Exception
             handleError(Me.Name, "LoadListEntries", ex.Message)
@@ -1149,15 +1140,7 @@ Partial Public Class frmMain
 
     Public Sub LoadPrintTemplates()
         Try
-            ListView6.Items.Clear()
-            Dim dv As DataView = returnDataView("SELECT template_id, templatename, ls FROM tbl_templatesMail ORDER BY templatename;", conStr)
-            Dim i As Integer
-            For i = 0 To dv.Count - 1
-                Dim item As New ListViewItem(dv.Item(i).Item(1).ToString & "")
-                item.Tag = dv.Item(i).Item(0)
-                item.SubItems.Add(dv.Item(i).Item(2).ToString.Replace("|", " x "))
-                ListView6.Items.Add(item)
-            Next
+            FillListView(ListView6, returnDataView("SELECT template_id, templatename, ls FROM tbl_templatesMail ORDER BY templatename;", conStr))
             loadedPrint = 0
             PubReloadPrintTemplates = False
         Catch ex As Exception
