@@ -34,8 +34,8 @@ Public Class TestHelpers
 End Class
 
 ''' <summary>
-''' While it lives, every message box (and any other modal form that is not excepted) is closed
-''' with Answer as its result; Texts keeps what each box said.
+''' While it lives, every message box that opens is closed with Answer as its result; Texts keeps
+''' what each box said.
 ''' </summary>
 Public Class DialogAnswerer
     Implements IDisposable
