@@ -24,7 +24,7 @@ Partial Public Class frmMain
             Dim mDate As Date = Date.Now
             ' Only the offset needs a separate format. With "zzz", "+02:00" becomes "+0200" once
             ' the colon is dropped.
-            Dim strDate1 As String = mDate.ToString("ddd, d MMM yyyy hh:mm:ss")
+            Dim strDate1 As String = mDate.ToString("ddd, d MMM yyyy HH:mm:ss")
             Dim strDate2 As String = mDate.ToString("zzz").Replace(":", "")
 
             pBoundary2 = Now.ToFileTimeUtc

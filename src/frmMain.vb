@@ -651,7 +651,7 @@ Partial Public Class frmMain
 		'
 		Me.GroupM2.Controls.Add(Me.txtMailServer)
 		Me.GroupM2.Controls.Add(Me.Label13)
-		Me.GroupM2.Location = New System.Drawing.Point(8, 344)
+		Me.GroupM2.Location = New System.Drawing.Point(8, 216)
 		Me.GroupM2.Name = "GroupM2"
 		Me.GroupM2.Size = New System.Drawing.Size(392, 80)
 		Me.GroupM2.TabIndex = 23

@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Starts the servers that stand in for the outside world on this machine, for runs and tests:
-# - an SMTP server on port 25 of 127.0.0.1 (Debian's python3-aiosmtpd) that keeps each message it
-#   receives in the maildir $SMARTMAIL_MAILDIR (default /tmp/smartmail-mail);
+# - an SMTP server on port 25 of 127.0.0.1 (stubs/smtpd.py) that keeps each message it receives,
+#   byte for byte, in the maildir $SMARTMAIL_MAILDIR (default /tmp/smartmail-mail);
 # - dnsmasq on 127.0.0.1 with MX records: example.test -> localhost (the SMTP server above),
 #   unreachable.test -> 127.0.0.2 (where nothing listens); point the dnsapi stand-in at it with
 #   SMARTMAIL_DNS_SERVER=127.0.0.1;
@@ -12,7 +12,7 @@ maildir=${SMARTMAIL_MAILDIR:-/tmp/smartmail-mail}
 mkdir -p "$maildir/tmp" "$maildir/new" "$maildir/cur"
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/25) 2>/dev/null; then
-  nohup /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox "$maildir" >/tmp/smartmail-smtp.log 2>&1 &
+  nohup /usr/bin/python3 "$(dirname "$0")/smtpd.py" 127.0.0.1 25 "$maildir" >/tmp/smartmail-smtp.log 2>&1 &
 fi
 
 if [ ! -s /tmp/smartmail-dnsmasq.pid ] || ! kill -0 "$(cat /tmp/smartmail-dnsmasq.pid)" 2>/dev/null; then

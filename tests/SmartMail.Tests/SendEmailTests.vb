@@ -68,17 +68,36 @@ Public Class SendEmailTests
     Public Sub DirectCampaignSendsMultipartMailAndListsTheUnreachableAddress()
         MakeListAndTemplate()
         Dim subject As String = "Direct " & Guid.NewGuid().ToString("N")
-        Using answerer As New DialogAnswerer, main As New frmMain
-            main.Show()
-            Dim texts As List(Of String) = SendCampaign(main, False, subject)
-            Assert.Equal(2, texts.Count)
-            Assert.Contains("multipart/alternative", texts(0))
-            Assert.Contains(texts, Function(t) t.Contains("Dear Ann of Paris"))
-            Assert.Contains(texts, Function(t) t.Contains("<p>Dear Bob of Rome</p>"))
-            Assert.Equal("cy@unreachable.test", main.ListView5.Items.Cast(Of ListViewItem)().Single().Text)
-            main.ListView5.Items(0).Selected = True
-            main.btnDleteS.PerformClick()
-        End Using
+        ' Sent in a zone where it is 18:xx now, so a 12-hour Date header would show 06.
+        Dim offset As Integer = 18 - Date.UtcNow.Hour
+        If offset > 14 Then offset -= 24
+        Environment.SetEnvironmentVariable("TZ", "Etc/GMT" & (-offset).ToString("+0;-0;#"))
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Using answerer As New DialogAnswerer, main As New frmMain
+                main.Show()
+                Dim texts As List(Of String) = SendCampaign(main, False, subject)
+                Assert.Equal(2, texts.Count)
+                Dim name As String
+                For Each name In New String() {"Ann of Paris", "Bob of Rome"}
+                    Dim text As String = texts.Single(Function(t) t.Contains("Dear " & name))
+                    Dim header As String = text.Substring(0, text.IndexOf(vbCrLf & vbCrLf))
+                    Dim body As String = text.Substring(header.Length)
+                    Assert.Contains("Content-Type: multipart/alternative", header)
+                    Assert.Matches("Date: .* 1[89]:\d\d:\d\d ", header)
+                    Dim plain As Integer = body.IndexOf("Content-Type: text/plain")
+                    Dim html As Integer = body.IndexOf("Content-Type: text/html")
+                    Assert.Contains("Dear " & name, body.Substring(plain, html - plain))
+                    Assert.Contains("<p>Dear " & name & "</p>", body.Substring(html))
+                Next
+                Assert.Equal("cy@unreachable.test", main.ListView5.Items.Cast(Of ListViewItem)().Single().Text)
+                main.ListView5.Items(0).Selected = True
+                main.btnDleteS.PerformClick()
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("TZ", Nothing)
+            TimeZoneInfo.ClearCachedData()
+        End Try
         Assert.Equal("3|2|1", String.Join("|", TestHelpers.Rows("SELECT totalsent, good, bad FROM tbl_campaigns;")(0).Row.ItemArray))
         Assert.Equal(0, TestHelpers.Rows("SELECT * FROM tbl_ListEntries WHERE email='cy@unreachable.test';").Count)
         Assert.Equal(2, TestHelpers.Rows("SELECT * FROM tbl_ListEntries;").Count)
