@@ -149,8 +149,8 @@ Public Class frmEnvPrinter
                 If lblHeight2 < 0 Or lblWidth2 < 0 Then Exit Sub
             End If
 
-            Dim myPen As Pen = New Pen(Drawing.Color.Black)
-            Dim aBrush As SolidBrush = New SolidBrush(Drawing.Color.Black)
+            Dim myPen As Pen = New Pen(clr)
+            Dim aBrush As SolidBrush = New SolidBrush(clr)
 
             ' Outlines are drawn only for preview, so the printed envelopes carry text alone.
             If isJob = False Then
