@@ -15,8 +15,7 @@ Public Class PageSetup
             dlg.PageSettings = New PageSettings()
             ' Stays Nothing when the default printer lists no exact size match.
             dlg.PageSettings.PaperSize = GetTxPaperSize(tx.PageSize, IsLandscape)
-            ' Outside en-US the margins are scaled by 2.54, and Landscape is only set in the en-US
-            ' branch.
+            ' Outside en-US the margins are scaled by 2.54.
             If CultureInfo.CurrentCulture.Name <> "en-US" Then
                 dlg.PageSettings.Margins = New Margins(CInt(tx.PageMargins.Left * 2.54), _
                     CInt(tx.PageMargins.Right * 2.54), _
@@ -27,8 +26,8 @@ Public Class PageSetup
                     tx.PageMargins.Right, _
                     tx.PageMargins.Top, _
                     tx.PageMargins.Bottom)
-                dlg.PageSettings.Landscape = IsLandscape
             End If
+            dlg.PageSettings.Landscape = IsLandscape
 
             If dlg.ShowDialog() = DialogResult.OK Then
                 ' Paper sizes are portrait, so landscape swaps width and height back for the

@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/SmartMail.Tests/SmartMail.Tests.vbproj -nologo -v q
 bash stubs/servers.sh
-export MONO_IOMAP=all SMARTMAIL_DNS_SERVER=127.0.0.1 WINDIR="$(mktemp -d)"
+export LANG=en_US.UTF-8 MONO_IOMAP=all SMARTMAIL_DNS_SERVER=127.0.0.1 WINDIR="$(mktemp -d)"
 runner=$(find ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48 -name xunit.console.exe)
 cd bin
 rm -f test-results.xml

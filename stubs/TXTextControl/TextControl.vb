@@ -78,7 +78,9 @@ Namespace TXTextControl
 
         Public Overloads Sub Load(ByVal text As String, ByVal type As StringStreamType)
             If type = StringStreamType.RichTextFormat Then
-                Me.Rtf = text
+                ' The \par that ends the last paragraph is dropped: Mono's RichTextBox would read
+                ' it as the start of another, empty one.
+                Me.Rtf = System.Text.RegularExpressions.Regex.Replace(text, "\\par(?![a-z])(?=[\s}]*$)", "")
             Else
                 Me.Text = text
             End If

@@ -17,17 +17,26 @@ Public Class PrintTests
     ''' The dialog frmEditTemplates opens with ShowDialog is answered by filling in the name.
     ''' </summary>
     Private Shared Sub NameDialog(ByVal name As String)
-        Dim timer As New Timer
-        timer.Interval = 30
-        AddHandler timer.Tick, Sub()
-                                   If P_frmNewMailName IsNot Nothing AndAlso P_frmNewMailName.Visible Then
-                                       timer.Stop()
-                                       P_frmNewMailName.txtName.Text = name
-                                       P_frmNewMailName.Button1.PerformClick()
-                                   End If
-                               End Sub
-        timer.Start()
+        TestHelpers.WhenShown(Function(f) f Is P_frmNewMailName,
+                              Sub(f)
+                                  P_frmNewMailName.txtName.Text = name
+                                  P_frmNewMailName.Button1.PerformClick()
+                              End Sub)
     End Sub
+
+    Private Shared Sub PressOK(ByVal title As String)
+        TestHelpers.WhenShown(Function(f) f.Text = title, Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+    End Sub
+
+    Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Private Shared Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) New Control() {c}.Concat(Descendants(c)))
+    End Function
+
+    Private Shared Function Margins(ByVal tx As TXTextControl.TextControl) As Integer()
+        Return New Integer() {tx.PageMargins.Left, tx.PageMargins.Top, tx.PageMargins.Right, tx.PageMargins.Bottom}
+    End Function
 
     <Fact>
     Public Sub TemplateSavesListsComesBackAndOverwritesByName()
@@ -35,12 +44,34 @@ Public Class PrintTests
         NameDialog("Letter")
         SaveTemplate(0, "Letter", "Dear <firstname_1>")
         Dim id As Long = getLongValue(returnSingleRecord("SELECT template_id FROM tbl_templatesMail;", conStr))
-        Using editor As New frmEditTemplates
-            editor.templateId = id
-            editor.Show()
-            Assert.Contains("Dear <firstname_1>", editor.TextControl1.Text)
-            Assert.Equal(New Integer() {50, 60, 70, 80}, New Integer() {editor.TextControl1.PageMargins.Left, editor.TextControl1.PageMargins.Top, editor.TextControl1.PageMargins.Right, editor.TextControl1.PageMargins.Bottom})
-            Assert.Equal(New Size(1100, 850), editor.TextControl1.PageSize)
+        ' Loaded, put through Page Setup and OK without a change, and saved, twice: the text, the
+        ' landscape page and the margins stay as they were.
+        Dim round As Integer
+        For round = 1 To 3
+            Using answerer As New DialogAnswerer, editor As New frmEditTemplates
+                P_frmEditTemplates = editor
+                editor.templateId = id
+                editor.Show()
+                Assert.Equal("Dear <firstname_1>", editor.TextControl1.Text)
+                Assert.Equal(New Integer() {50, 60, 70, 80}, Margins(editor.TextControl1))
+                Assert.Equal(New Size(1100, 850), editor.TextControl1.PageSize)
+                If round = 3 Then Exit For
+                PressOK("Page Setup")
+                editor.btnPageSetup.PerformClick()
+                NameDialog("Letter")
+                editor.btnSave.PerformClick()
+                Assert.Empty(answerer.Texts)
+            End Using
+        Next
+        ' Outside en-US the page stays landscape too.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Using tx As New TXTextControl.TextControl
+            tx.PageSize = New Size(1100, 850)
+            PressOK("Page Setup")
+            Call New PageSetup().ShowDialog(tx)
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            Assert.Equal(New Size(1100, 850), tx.PageSize)
         End Using
         NameDialog("Letter")
         Assert.Equal("This template already exists! Do you want to overwrite it?", SaveTemplate(0, "Letter", "Second", DialogResult.Yes).Single())
@@ -131,17 +162,33 @@ Public Class PrintTests
         Using env As New frmEnvPrinter
             env.dvQ = TestHelpers.Rows("SELECT entry_id, FirstName, LastName, Company, Address1, Address2, City, State, Zip FROM tbl_ListEntries;")
             env.Show()
-            Dim closer As New Timer
-            closer.Interval = 200
-            AddHandler closer.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                            If TypeOf f Is PrintPreviewDialog Then closer.Stop() : f.Close()
-                                        Next
-                                    End Sub
-            closer.Start()
+            ' Color: the dialog's red swatch, then OK.
+            TestHelpers.WhenShown(Function(f) f.Text = "Color",
+                                  Sub(f)
+                                      Dim swatch As Control = Descendants(f).First(Function(c) c.GetType().Name = "SmallColorControl" AndAlso CType(c.GetType().GetProperty("InternalColor").GetValue(c), Color).ToArgb() = Color.Red.ToArgb())
+                                      swatch.GetType().GetMethod("OnClick", Flags).Invoke(swatch, New Object() {EventArgs.Empty})
+                                      PressOK("Color")
+                                  End Sub)
+            env.btnColor.PerformClick()
+            Dim page As Bitmap = Nothing
+            Dim pages As Reflection.FieldInfo = GetType(PrintPreviewControl).GetField("page_infos", Flags)
+            TestHelpers.WhenShown(Function(f) TypeOf f Is PrintPreviewDialog AndAlso pages.GetValue(CType(f, PrintPreviewDialog).PrintPreviewControl) IsNot Nothing,
+                                  Sub(f)
+                                      page = New Bitmap(CType(pages.GetValue(CType(f, PrintPreviewDialog).PrintPreviewControl), Printing.PreviewPageInfo())(0).Image)
+                                      f.Close()
+                                  End Sub)
             env.btnPreview.PerformClick()
-            Dim strTo = GetType(frmEnvPrinter).GetField("strTo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(env)
+            Dim strTo = GetType(frmEnvPrinter).GetField("strTo", Flags).GetValue(env)
             Assert.Equal("Acme" & vbCrLf & "Ann Lee" & vbCrLf & "1 Main St" & vbCrLf & "Paris, TX 75460", strTo)
+            Dim drawn As New List(Of Color)
+            Dim x, y As Integer
+            For x = 0 To page.Width - 1
+                For y = 0 To page.Height - 1
+                    If page.GetPixel(x, y).GetBrightness() < 0.9 Then drawn.Add(page.GetPixel(x, y))
+                Next
+            Next
+            Assert.NotEmpty(drawn)
+            Assert.All(drawn, Sub(c) Assert.True(c.R > c.G + 40 And c.G = c.B))
         End Using
     End Sub
 

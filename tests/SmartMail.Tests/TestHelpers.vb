@@ -27,6 +27,23 @@ Public Class TestHelpers
         PubReloadTemplatesM = True : PubReloadPrintTemplates = True : PubReloadPrintTemplatesM = True : PubReloadListsMP = True
     End Sub
 
+    ''' <summary>
+    ''' The first time a visible form matches isIt, answer is done with it: for the dialogs that
+    ''' the code opens with ShowDialog.
+    ''' </summary>
+    Public Shared Sub WhenShown(ByVal isIt As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
+        Dim timer As New Timer
+        timer.Interval = 30
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso isIt(f))
+                                   If shown IsNot Nothing Then
+                                       timer.Stop()
+                                       answer(shown)
+                                   End If
+                               End Sub
+        timer.Start()
+    End Sub
+
     Public Shared Function Rows(ByVal sql As String) As DataView
         Return returnDataView(sql, conStr)
     End Function
