@@ -1,14 +1,33 @@
 Public Class EmailTemplateTests
 
-    Private Shared Function SaveAs(ByVal name As String, ByVal html As String) As List(Of String)
-        Using answerer As New DialogAnswerer, mail As New frmMailForm, saveForm As New frmSaveAs
-            mail.Show()
-            P_MailForm = mail
-            mail.txtHTMLCode.Text = html
-            mail.txtPlainText.Text = "Hello [firstname]"
-            saveForm.Show()
-            saveForm.TextBox1.Text = name
-            saveForm.btnSave.PerformClick()
+    ''' <summary>
+    ''' File > Create New Email Template, html written, Save As with name typed and Save pressed; a
+    ''' Save As still open after that is cancelled. Returns the messages shown; editorText is the
+    ''' HTML the editor holds if it is still open then (after which it is closed), else Nothing.
+    ''' </summary>
+    Private Shared Function SaveAs(ByVal name As String, ByVal html As String, Optional ByRef editorText As String = Nothing) As List(Of String)
+        Dim text As String = Nothing
+        Using answerer As New DialogAnswerer, main As New frmMain
+            main.Show()
+            TestHelpers.WhenShown(Function(f) TypeOf f Is frmMailForm,
+                                  Sub(f)
+                                      Dim mail As frmMailForm = CType(f, frmMailForm)
+                                      mail.txtHTMLCode.Text = html
+                                      mail.txtPlainText.Text = "Hello [firstname]"
+                                      TestHelpers.WhenShown(Function(d) TypeOf d Is frmSaveAs,
+                                                            Sub(d)
+                                                                CType(d, frmSaveAs).TextBox1.Text = name
+                                                                CType(d, frmSaveAs).btnSave.PerformClick()
+                                                                If d.Visible Then CType(d, frmSaveAs).btnCancel.PerformClick()
+                                                            End Sub)
+                                      mail.btnSaveAs.PerformClick()
+                                      If mail.Visible Then
+                                          text = mail.txtHTMLCode.Text
+                                          mail.btnClose.PerformClick()
+                                      End If
+                                  End Sub)
+            main.MenuItem8.PerformClick()
+            editorText = text
             Return answerer.Texts
         End Using
     End Function
@@ -16,9 +35,14 @@ Public Class EmailTemplateTests
     <Fact>
     Public Sub SaveAsRefusesAnEmptyNameOrANameInUse()
         TestHelpers.FreshDatabase()
-        Assert.Equal("Please enter a name for this email template!", SaveAs("", "<p>x</p>").Single())
-        Assert.Equal("Mail Template Saved!", SaveAs("News", "<p>Hello [firstname]</p>").Single())
-        Assert.Equal("This name already exists!", SaveAs("News", "<p>x</p>").Single())
+        Dim editorText As String = Nothing
+        ' A refused Save As leaves the editor open with its text; a saved one closes it.
+        Assert.Equal("Please enter a name for this email template!", SaveAs("", "<p>x</p>", editorText).Single())
+        Assert.Equal("<p>x</p>", editorText)
+        Assert.Equal("Mail Template Saved!", SaveAs("News", "<p>Hello [firstname]</p>", editorText).Single())
+        Assert.Null(editorText)
+        Assert.Equal("This name already exists!", SaveAs("News", "<p>x</p>", editorText).Single())
+        Assert.Equal("<p>x</p>", editorText)
         Assert.Equal(1, TestHelpers.Rows("SELECT * FROM tbl_Templates;").Count)
     End Sub
 

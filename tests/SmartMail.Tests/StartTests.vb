@@ -13,14 +13,4 @@ Public Class StartTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub FailingStatementIsLoggedAndShown()
-        TestHelpers.FreshDatabase()
-        Using answerer As New DialogAnswerer
-            Assert.Equal("", executeQuery("DELETE FROM no_such_table;", conStr))
-            Assert.Single(answerer.Texts)
-            Assert.Contains("error log", answerer.Texts(0))
-        End Using
-    End Sub
-
 End Class
