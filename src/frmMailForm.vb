@@ -54,11 +54,12 @@ Public Class frmMailForm
     Private Sub btnSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveAs.Click
         P_MailForm = Me
         If P_SaveAs Is Nothing Then P_SaveAs = New frmSaveAs
-        Dim lastId As String = returnSingleRecord("SELECT Max(template_id) FROM tbl_Templates;", conStr)
+        Const lastIdSql As String = "SELECT Max(template_id) FROM tbl_Templates;"
+        Dim lastId As String = returnSingleRecord(lastIdSql, conStr)
         P_SaveAs.ShowDialog()
         ' frmSaveAs closes this form after a save, but Mono ignores Close on a form beneath a
         ' modal dialog, so the form closes itself here when Save As added a template.
-        If returnSingleRecord("SELECT Max(template_id) FROM tbl_Templates;", conStr) <> lastId Then Me.Close()
+        If returnSingleRecord(lastIdSql, conStr) <> lastId Then Me.Close()
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
