@@ -122,12 +122,19 @@ Public Class MailSenderClass
 						oConnection.ReceiveTimeout = ReceiveTimeOut
 
 						' If Connect blocks for 3000 ms, the Elapsed handler closes
-						' oConnection, which makes Connect throw and lands in the Catch below.
+						' oConnection, which makes Connect throw.
 						TCPtimeouttimer = New System.Timers.Timer(3000)
 						TCPtimeouttimer.Start()
-						' A failed or timed-out connect ends the whole call through the Catch;
-						' hosts later in the list are not tried.
-						oConnection.Connect(MXRecord, 25) 'SMTP port is 25
+						' A failed or timed-out connect moves on to the next host in the list.
+						Try
+							oConnection.Connect(MXRecord, 25) 'SMTP port is 25
+						Catch Ex As Exception
+							TCPtimeouttimer.Stop()
+							TCPtimeouttimer.Close()
+							oConnection.Close()
+							RetVal = "Error: Remote sever not found:" & MXRecord
+							Continue For
+						End Try
 						TCPtimeouttimer.Stop()
 						TCPtimeouttimer.Close()
 
@@ -149,10 +156,20 @@ Public Class MailSenderClass
 							If ValidResponse(sTemp) Then
 								sTemp = TalkToServer(oStream, "DATA" & vbCrLf)
 								strResponse.Append(TrimText(sTemp))
-								' The lone "." line ends the DATA section, which is why the
-								' body goes through DotStuff first.
-								sTemp = TalkToServer(oStream, DotStuff(MailBody) & vbCrLf & "." & vbCrLf)
-								strResponse.Append(TrimText(sTemp))
+								' The body goes only after a 3xx ("354") reply to DATA. The lone
+								' "." line ends the DATA section, which is why the body goes
+								' through DotStuff first.
+								If (sTemp & "").StartsWith("3") Then
+									sTemp = TalkToServer(oStream, DotStuff(MailBody) & vbCrLf & "." & vbCrLf)
+									strResponse.Append(TrimText(sTemp))
+								End If
+								' The reply to the message (or to a rejected DATA) decides the
+								' result, whatever earlier hosts answered.
+								If ValidResponse(sTemp) Then
+									RetVal = "ok"
+								Else
+									RetVal = "Remote sever returnd error:" & sTemp
+								End If
 								sTemp = TalkToServer(oStream, "QUIT" & vbCrLf)
 								strResponse.Append(TrimText(sTemp))
 								oConnection.Close() 'Close the TCP connection
@@ -179,6 +196,7 @@ Public Class MailSenderClass
 			End If
 			Return RetVal
 		Catch Ex As Exception
+			If oConnection IsNot Nothing Then oConnection.Close()
 			oConnection = Nothing 'Release the TCP connection object
 			oStream = Nothing 'Release the stream object
 			If TCPtimeouttimer IsNot Nothing Then
@@ -222,12 +240,15 @@ Public Class MailSenderClass
            Try
                Dim ByteData(1024) As Byte 'Byte array with 1025 elements
                Dim NumBytes As Integer, Result As String
-               ' One Read returns at most 1024 bytes of what has arrived so far; when the server
-               ' closes the stream Read returns 0 and the function returns Nothing.
-               NumBytes = oStream.Read(ByteData, 0, 1024) 'Read a response from the server
-               If NumBytes > 0 Then
-                   Result = Encoding.ASCII.GetString(ByteData, 0, NumBytes)
-               End If
+               ' Reads until the reply's last line ("250 OK", not a "250-" continuation) has
+               ' arrived whole; when the server closes the stream first, Read returns 0 and the
+               ' function returns what came, or Nothing.
+               Do
+                   NumBytes = oStream.Read(ByteData, 0, 1024) 'Read a response from the server
+                   If NumBytes > 0 Then
+                       Result &= Encoding.ASCII.GetString(ByteData, 0, NumBytes)
+                   End If
+               Loop While NumBytes > 0 AndAlso Not Regex.IsMatch(Result, "(^|\n)\d\d\d( [^\n]*)?\r\n\z")
                Return Result 'Returns the Result as a string to the calling routine
            Catch Ex As Exception
                Return "" 'Returns an empty string to the calling routine
@@ -235,8 +256,8 @@ Public Class MailSenderClass
        End Function
        Private Function SendData(ByRef oStream As NetworkStream, ByVal sToSend As String) As String
            Try
-               Dim ByteWrite As Byte() = System.Text.Encoding.ASCII.GetBytes(sToSend.ToCharArray)
-               'Convert to ASCII characters to a byte array to be sent through the TCP socket
+               Dim ByteWrite As Byte() = System.Text.Encoding.GetEncoding("iso-8859-1").GetBytes(sToSend.ToCharArray)
+               'Convert to the iso-8859-1 bytes that the message headers declare, to be sent through the TCP socket
                oStream.Write(ByteWrite, 0, ByteWrite.Length)
                'Write to the stream
                Dim sResponse As String
@@ -337,6 +358,7 @@ Public Class MailSenderClass
 					End If
 					ptrMem = MXrecord1.pNext
 				End While
+				DnsRecordListFree(ptr, 1) ' 1 is DnsFreeRecordList: the records are copied into dt
 				'we have all for MX records in the DataTable 
 				ds.Tables.Add(dt)
 				drv1 = ds.Tables(0).DefaultView
@@ -361,7 +383,8 @@ Public Class MailSenderClass
 					row.Item("Order") = 20
 					row.Item("MXRecord") = domain
 					dt.Rows.Add(row)
-					ds.Tables.Add(dt)
+					' A query that succeeded with no MX records has added dt already.
+					If Not ds.Tables.Contains(dt.TableName) Then ds.Tables.Add(dt)
 					drv1 = ds.Tables(0).DefaultView
 				End If
 			Else

@@ -118,6 +118,11 @@ Public Class RichTextPrinter
     End Sub
 
     Private Sub printDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ' For a Single, Nothing is 0, so the transform is applied only for a nonzero angle. It
+        ' comes first, so that what is drawn below is turned.
+        If flipAngle <> Nothing Then
+            e.Graphics.RotateTransform(flipAngle)
+        End If
         ' The value returned here is where the next page starts; pages keep coming only while it
         ' stays below TextLength.
         m_nFirstCharOnPage = myRichTextBoxEx.FormatRange(False, e, m_nFirstCharOnPage, myRichTextBoxEx.TextLength)
@@ -131,11 +136,6 @@ Public Class RichTextPrinter
             e.Graphics.DrawString("DEMO", myFont, myBrush, 250, 200)
             e.Graphics.DrawString("DEMO", myFont, myBrush, 250, 600)
         End If
-        ' For a Single, Nothing is 0, so the transform is applied only for a nonzero angle.
-        If flipAngle <> Nothing Then
-            e.Graphics.RotateTransform(flipAngle)
-        End If
-
         ' Nothing resets this count, so it totals pages across every job this instance prints.
         iPages += 1
 

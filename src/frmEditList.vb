@@ -110,10 +110,11 @@ Public Class frmEditList
                 Me.Close()
             Else
                 Me.Cursor = Cursors.WaitCursor
-                ' Entries are moved or deleted first. Only then is the list row itself deleted.
+                ' Entries are moved or deleted first. Only then is the list row itself deleted,
+                ' and only when none of its entries is left behind by a failed merge.
                 Call MergeLists(lngAlreadyExists)
                 strSQL = "DELETE from  tbl_lists  where list_id=" & mlist_id & ";"
-                executeQuery(strSQL, conStr)
+                If returnDataView("SELECT entry_id FROM tbl_ListEntries WHERE list_id=?;", conStr, mlist_id).Count = 0 Then executeQuery(strSQL, conStr)
                 Me.Cursor = Cursors.Arrow
                 Me.Close()
             End If

@@ -90,18 +90,18 @@ Public Class frmEnvPrinter
 
             ' In portrait the paper's height becomes pgWidth and its width pgHeight, so the layout
             ' always works on the sheet turned sideways.
-            If PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape Then
-                pgWidth = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width
-                pgHeight = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Height
+            If PrintDocument1.DefaultPageSettings.Landscape Then
+                pgWidth = PrintDocument1.DefaultPageSettings.PaperSize.Width
+                pgHeight = PrintDocument1.DefaultPageSettings.PaperSize.Height
             Else
-                pgHeight = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width
-                pgWidth = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Height
+                pgHeight = PrintDocument1.DefaultPageSettings.PaperSize.Width
+                pgWidth = PrintDocument1.DefaultPageSettings.PaperSize.Height
             End If
 
-            Dim mgTop As Integer = PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Top
-            Dim mgBottom As Integer = PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Bottom
-            Dim mgLeft As Integer = PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Left
-            Dim mgRight As Integer = PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Right
+            Dim mgTop As Integer = PrintDocument1.DefaultPageSettings.Margins.Top
+            Dim mgBottom As Integer = PrintDocument1.DefaultPageSettings.Margins.Bottom
+            Dim mgLeft As Integer = PrintDocument1.DefaultPageSettings.Margins.Left
+            Dim mgRight As Integer = PrintDocument1.DefaultPageSettings.Margins.Right
 
 
             Dim to_pg_x, to_pg_y, from_pg_x, from_pg_y As Integer
@@ -187,6 +187,8 @@ Public Class frmEnvPrinter
                 e.Graphics.DrawString(strTo, ft, aBrush, 0, 0)
 
             End If
+            myPen.Dispose()
+            aBrush.Dispose()
 
         Catch ex As Exception
             handleError(ex.Message & "|-|" & Me.Name & ":PrintDocument1_PrintPage")
@@ -279,12 +281,17 @@ Public Class frmEnvPrinter
         LoadMyInfo()
         isJob = True
         disableG()
-        ' PrintEnvelopes runs on a pool thread. The controls stay disabled until
+        ' PrintEnvelopes is started on a pool thread. The controls stay disabled until
         ' PrintEnvelopesComplete calls enableG.
         Dim ar As IAsyncResult = o_MyDelegate.BeginInvoke(o_MyCallback, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Started on a pool thread by btnPrint_Click, it runs itself on the form's thread: its dialogs,
+    ''' status bar and cursor, and PrintPage's text boxes, belong to that thread.
+    ''' </summary>
     Public Function PrintEnvelopes() As Boolean
+        If Me.InvokeRequired Then Return Me.Invoke(o_MyDelegate)
         Try
 
             Dim numPrinters As Integer = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count
@@ -351,6 +358,11 @@ Public Class frmEnvPrinter
     End Function
 
     Private Sub PrintEnvelopesComplete(ByVal ar As IAsyncResult)
+        ' Runs again on the form's thread, which owns the cursor and the controls.
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(o_MyCallback, ar)
+            Exit Sub
+        End If
         Try
             Dim d As PrintEnvelopesDelegate = CType(CType(ar, AsyncResult).AsyncDelegate, PrintEnvelopesDelegate)
             Dim r As Boolean = d.EndInvoke(ar)
@@ -391,13 +403,14 @@ Public Class frmEnvPrinter
 
         If pageSetupDialogResult = DialogResult.OK Then
 
-            ' PrintPage reads margins and orientation from PrinterSettings.DefaultPageSettings, so
-            ' the chosen values are copied there.
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Top = pageSetup.PageSettings.Margins.Top
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Bottom = pageSetup.PageSettings.Margins.Bottom
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Left = pageSetup.PageSettings.Margins.Left
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Right = pageSetup.PageSettings.Margins.Right
-            PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape = pageSetup.PageSettings.Landscape
+            ' PrintPage reads margins and orientation from the document's DefaultPageSettings (a
+            ' printer's DefaultPageSettings is a new copy on each read), so the chosen values are
+            ' copied there.
+            PrintDocument1.DefaultPageSettings.Margins.Top = pageSetup.PageSettings.Margins.Top
+            PrintDocument1.DefaultPageSettings.Margins.Bottom = pageSetup.PageSettings.Margins.Bottom
+            PrintDocument1.DefaultPageSettings.Margins.Left = pageSetup.PageSettings.Margins.Left
+            PrintDocument1.DefaultPageSettings.Margins.Right = pageSetup.PageSettings.Margins.Right
+            PrintDocument1.DefaultPageSettings.Landscape = pageSetup.PageSettings.Landscape
         Else
             Exit Sub
 

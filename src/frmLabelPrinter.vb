@@ -237,7 +237,7 @@ Public Class frmLabelPrinter
 			' the end of ArrayList1 stay blank.
 			For L = 0 To Rows - 1
 				For k = 0 To Columns - 1
-					Dim rf As RectangleF = New System.Drawing.RectangleF(HLine(k) + lPaddingL, VLine(L) + lPaddingT, labelW - lPaddingL, labelH - lPaddingB)
+					Dim rf As RectangleF = New System.Drawing.RectangleF(HLine(k) + lPaddingL, VLine(L) + lPaddingT, labelW - lPaddingL - lPaddingR, labelH - lPaddingT - lPaddingB)
 					Dim rfNew As RectangleF = rf
 					If cnt < eCount Then
 						Dim lText As String = ArrayList1.Item(cnt).ToString
@@ -247,6 +247,8 @@ Public Class frmLabelPrinter
 					cnt = cnt + 1
 				Next
 			Next
+			BackPen.Dispose()
+			backBrush.Dispose()
 		Catch ex As Exception
 			handleError(ex.Message & "|-|" & Me.Name & ":PrintDocument1_PrintPage")
 		End Try
@@ -492,6 +494,8 @@ Public Class frmLabelPrinter
 				' default controller shows.
 				Dim prController As New Printing.StandardPrintController
 				PrintDocument1.PrintController = prController
+				' As in btnPreview_Click: the layout was computed for this orientation.
+				PrintDocument1.DefaultPageSettings.Landscape = CType(Landscape, Boolean)
 				Dim rCount As Integer = dvQ.Count
 				Dim RowsPage As Integer = Columns * Rows
 				If rCount > 0 Then

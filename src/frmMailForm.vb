@@ -42,7 +42,7 @@ Public Class frmMailForm
                 MsgBox("This template is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
                 Exit Sub
             End If
-            executeQuery("UPDATE tbl_Templates SET HTML=?, PlainText=?, templateType=?, lastsaved=? WHERE template_id=?;", conStr, html, plainText, IIf(RadioHTML.Checked, 1, 0), Date.Now.ToString, templateId)
+            executeQuery("UPDATE tbl_Templates SET HTML=?, PlainText=?, templateType=?, lastsaved=? WHERE template_id=?;", conStr, html, plainText, IIf(RadioHTML.Checked, 1, 0), Date.Now, templateId)
             PubReloadTemplates = True
             PubReloadTemplatesM = True
             MsgBox("Mail Template Saved!", MsgBoxStyle.Information, "Smart Mailer 1.0")

@@ -75,6 +75,7 @@ Partial Public Class frmMain
                 sb.Append("Content-Type: text/html; CharSet = " & """iso-8859-1""" & CrLf)
                 sb.Append("Content-Transfer-Encoding: 7bit" & CrLf & CrLf)
                 sb.Append(templateCode & CrLf & CrLf)
+                sb.Append("------=_NextPart_" & boundPre & "--" & CrLf)
             Else
                 sb.Append("Content-Type: text/plain; CharSet = " & """iso-8859-1""" & CrLf)
                 sb.Append("Content-Transfer-Encoding: 7bit" & CrLf & CrLf)
@@ -90,10 +91,11 @@ Partial Public Class frmMain
     ''' Sends one message per row of dv and adds to good and bad without resetting them, so the
     ''' caller's starting values are included in the totals. Row columns must be in the order read
     ''' below: first name, last name, email, company, two address lines, city, state, zip, phone,
-    ''' fax, entry_id.
+    ''' fax, entry_id. It runs on a pool thread for a campaign, so the controls are changed
+    ''' through Invoke, on the thread that made them.
     ''' </summary>
     Public Function SendEmails(ByVal dv As DataView, ByVal fromName As String, ByVal fromEmail As String, ByVal subject As String, ByVal mailType As Integer, ByVal altText As String, ByVal html As String, ByVal server As String, ByRef good As Integer, ByRef bad As Integer) As Boolean
-        disablePages()
+        Me.Invoke(New MethodInvoker(AddressOf disablePages))
         Try
             Dim cont As Integer = dv.Count
             Dim firstname, lastname, email, company, address1, address2, city As String
@@ -146,10 +148,12 @@ Partial Public Class frmMain
                     fax = dv.Item(i).Item(10).ToString & ""
                     tagId = getLongValue(dv.Item(i).Item(11).ToString)
 
-                    Label8.Text = email
-                    ' Repaints the label now so the address being sent is shown while the loop
-                    ' keeps running.
-                    Label8.Refresh()
+                    Me.Invoke(New MethodInvoker(Sub()
+                                                    Label8.Text = email
+                                                    ' Repaints the label now so the address being sent is shown while the loop
+                                                    ' keeps running.
+                                                    Label8.Refresh()
+                                                End Sub))
 
                     html = html.Replace("[firstname]", firstname)
                     html = html.Replace("[lastname]", lastname)
@@ -190,14 +194,16 @@ Partial Public Class frmMain
                         good = good + 1
                     Else
 
-                        If GroupBox3.Enabled = False Then GroupBox3.Enabled = True
                         bad = bad + 1
-                        ' Each failure is listed with its Tag so the delete buttons can remove
-                        ' that entry by id.
-                        ItemX = New ListViewItem
-                        ItemX.Tag = tagId
-                        ItemX.Text = email
-                        ListView5.Items.Add(ItemX)
+                        Me.Invoke(New MethodInvoker(Sub()
+                                                        If GroupBox3.Enabled = False Then GroupBox3.Enabled = True
+                                                        ' Each failure is listed with its Tag so the delete buttons can remove
+                                                        ' that entry by id.
+                                                        ItemX = New ListViewItem
+                                                        ItemX.Tag = tagId
+                                                        ItemX.Text = email
+                                                        ListView5.Items.Add(ItemX)
+                                                    End Sub))
 
                     End If
 
@@ -206,9 +212,12 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            EnablePages()
+            Me.Invoke(New MethodInvoker(Sub()
+                                            EnablePages()
+                                            handleError(Me.Name, "SendEmails", ex.Message)
+                                        End Sub))
         End Try
-        EnablePages()
+        Me.Invoke(New MethodInvoker(AddressOf EnablePages))
     End Function
 
     ''' <summary>
@@ -276,10 +285,14 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Runs when the asynchronous SendEmails call ends. EndInvoke hands back the ByRef good and bad
-    ''' counts.
+    ''' Runs when the asynchronous SendEmails call ends, and again on the form's thread, where it
+    ''' does its work. EndInvoke hands back the ByRef good and bad counts.
     ''' </summary>
     Private Sub SendEmailsComplete(ByVal ar As IAsyncResult)
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New AsyncCallback(AddressOf SendEmailsComplete), ar)
+            Exit Sub
+        End If
         Dim ret As Boolean
         Dim good, bad As Integer
         Dim ad As SendEmailsDelegate = DirectCast(ar, AsyncResult).AsyncDelegate
@@ -297,11 +310,11 @@ Partial Public Class frmMain
             query = "INSERT INTO tbl_campaigns"
             query += "(campaignname, created, totalsent, good, bad, fromname, fromemail, executed) values "
             ' Single quotes are doubled so names and addresses stay inside their SQL string
-            ' literals. Date.Now is written in the current culture's format.
-            query += "('" & campaignName.Replace("'", "''") & "','" & Date.Now & "'," & total & "," & good & "," & bad & "," & "'"
-            query += companyName.Replace("'", "''") & "','" & fromEmail.Replace("'", "''") & "','" & Date.Now & "');"
+            ' literals. The dates go as parameters, so no culture's date format is in the SQL.
+            query += "('" & campaignName.Replace("'", "''") & "',?," & total & "," & good & "," & bad & "," & "'"
+            query += companyName.Replace("'", "''") & "','" & fromEmail.Replace("'", "''") & "',?);"
             ' A failed insert is ignored, so the form below is still re-enabled.
-            executeQuery(query, conStr)
+            executeQuery(query, conStr, Date.Now, Date.Now)
 
         Catch ex As Exception
 
@@ -613,7 +626,7 @@ Partial Public Class frmMain
                 For i = 0 To count - 1
                     Item = New ListViewItem
                     Item.Tag = dv.Item(i).Item(0)
-                    Item.Text = dv.Item(i).Item(1)
+                    Item.Text = dv.Item(i).Item(1).ToString & ""
                     Item.SubItems.Add(dv.Item(i).Item(2).ToString & "")
                     Item.SubItems.Add(dv.Item(i).Item(3).ToString & "")
                     Item.SubItems.Add(dv.Item(i).Item(4).ToString & "")

@@ -285,7 +285,7 @@ Partial Public Class frmMain
 #Region "Print"
 
     ''' <summary>
-    ''' Starts a print run on a background thread after the user picks a printer. o_MyDelegateP and
+    ''' Starts a print run from a background thread after the user picks a printer. o_MyDelegateP and
     ''' o_MyCallbackP must already be assigned, since BeginInvoke is called on them.
     ''' </summary>
     Public Sub SetPrinting()
@@ -348,9 +348,13 @@ Partial Public Class frmMain
     ''' Each contact goes into numbered placeholders such as &lt;firstname_1&gt; and
     ''' &lt;firstname_2&gt;. A page prints once all pPT slots are filled, and then the template is
     ''' restored from templateFile for the next page. Example: with pPT = 2, four selected rows
-    ''' print two pages, one after the second row and one after the fourth.
+    ''' print two pages, one after the second row and one after the fourth; a last page that is not
+    ''' full prints after the last selected row, with its empty slots blank. Started on a pool
+    ''' thread, it runs itself on the form's thread, which owns ListView7, ProgressBar1 and
+    ''' TextControl2, and lets that thread handle its messages (Cancel) between rows.
     ''' </summary>
     Public Function printMail() As Boolean
+        If Me.InvokeRequired Then Return Me.Invoke(o_MyDelegateP)
         Try
             Dim i, n, p, s, x, z, m1, ki, kj As Integer
             Dim eml, ema, cma, pma, lsta, cta, sta, ha, name, fax, Email, zip As String
@@ -465,12 +469,14 @@ Partial Public Class frmMain
                         For p = 0 To no - 1
                             ' Cancel is honoured between rows. The flag is cleared so the next run
                             ' starts normally.
+                            Application.DoEvents()
                             If stopPrinting = True Then 'hey baby, yes, trying to stop
                                 Me.ProgressBar1.Value = 0
                                 stopPrinting = False
                                 Exit Function
                             End If
                             If ListView7.Items(p).Selected = True Then
+                                rowc += 1
                                 ' Each ListView7 row must carry at least 11 subitems in this
                                 ' order: first name, last name, company, address 1, address 2,
                                 ' city, state, zip, email, phone, fax (as reloadPrintEntries fills them).
@@ -512,8 +518,9 @@ Partial Public Class frmMain
                                 temppl = temppl + 1
 
                                 ' Example with pPT = 4: slots 1 to 4 are filled, temppl reaches 5,
-                                ' and the page prints.
-                                If temppl > pPT Then
+                                ' and the page prints; so does the last selected row's page.
+                                If temppl > pPT Or rowc = rowc2 Then
+                                    If temppl <= pPT Then pfile = System.Text.RegularExpressions.Regex.Replace(pfile, "<(firstname|lastname|company|address1|address2|city|state|zip)_[" & temppl & "-" & pPT & "]>", "")
                                     'load page here
                                     strStreamType = StringStreamType.RichTextFormat
                                     TextControl2.Load(pfile, strStreamType)
@@ -539,10 +546,12 @@ Partial Public Class frmMain
                                     ' orientation, margins and paper size set below therefore stay
                                     ' on PrintDocument2 for the following pages too.
                                     ppS2 = PrintDocument2.DefaultPageSettings
-                                    ' A page wider than it is tall prints landscape. Landscape is
-                                    ' only ever switched on here, never off.
+                                    ' A page wider than it is tall prints landscape, any other
+                                    ' portrait.
                                     If hrs > dH Then
                                         ppS2.Landscape = True
+                                    Else
+                                        ppS2.Landscape = False
                                     End If
 
 
@@ -567,7 +576,7 @@ Partial Public Class frmMain
                                     TextControl2.Print(PrintDocument2)
 
 
-                                    ProgressBar1.Increment(1)
+                                    ProgressBar1.Increment(pPT)
                                     ProgressBar1.Focus()
                                     ProgressBar1.Refresh()
                                     ' Reset for the next page: slot numbering restarts at 1 and
@@ -602,10 +611,15 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Callback for the asynchronous printMail. Errors from EndInvoke are swallowed so enableG
-    ''' always runs and the print controls come back.
+    ''' Callback for the asynchronous printMail; it runs again on the form's thread, which owns the
+    ''' controls. Errors from EndInvoke are swallowed so enableG always runs and the print controls
+    ''' come back.
     ''' </summary>
     Private Sub printMailComplete(ByVal ar As IAsyncResult)
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(o_MyCallbackP, ar)
+            Exit Sub
+        End If
         Dim bSuccess As Boolean
         Dim nr, nc As Integer
         Try

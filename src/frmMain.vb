@@ -994,7 +994,7 @@ Partial Public Class frmMain
 		'MenuItem12
 		'
 		Me.MenuItem12.Index = 5
-		Me.MenuItem12.Shortcut = System.Windows.Forms.Shortcut.CtrlX
+		Me.MenuItem12.Shortcut = System.Windows.Forms.Shortcut.CtrlQ
 		Me.MenuItem12.Text = "Exit"
 		'
 		'MenuItem5

@@ -64,8 +64,9 @@ Public Class frmSaveAs
 
         'we save here
         SQL = "INSERT INTO tbl_Templates (templateName,templateType,HTML,PlainText,deleted,lastsaved)"
-        SQL &= " values ('" & templateName.Replace("'", "''") & "'," & intType & ",?,?,0,'" & Date.Now & "')"
-        InsertMail(SQL, conStr, rtf, txt)
+        SQL &= " values ('" & templateName.Replace("'", "''") & "'," & intType & ",?,?,0,?)"
+        ' The date goes as a parameter, so no culture's date format is in the SQL.
+        executeQuery(SQL, conStr, rtf, txt, Date.Now)
         PubReloadTemplates = True
         PubReloadTemplatesM = True
         MsgBox("Mail Template Saved!", MsgBoxStyle.Information, "Smart Mailer 1.0")

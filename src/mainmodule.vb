@@ -52,8 +52,8 @@ Module mainmodule
             If Not dv Is Nothing Then
                 N = dv.Count
                 If N > 0 Then
-                    FirstName = dv(0).Item("FirstName")
-                    LastName = dv(0).Item("LastName")
+                    FirstName = dv(0).Item("FirstName").ToString
+                    LastName = dv(0).Item("LastName").ToString
                     GetMyInfo = True
                 End If
             End If
@@ -117,9 +117,10 @@ Module mainmodule
 
         'intialize the temporary string
         Dim lReturnValue As String
+        Dim con As OleDb.OleDbConnection
         Try
             'Create the connection object
-            Dim con As New OleDb.OleDbConnection(conStrDB)
+            con = New OleDb.OleDbConnection(conStrDB)
             'Open the connection
             con.Open()
             'Create the command object
@@ -134,6 +135,8 @@ Module mainmodule
             'And return the value to the calling function
             lReturnValue = "ok"
         Catch ex As Exception
+            ' A statement that fails leaves the connection open, so it is closed here.
+            If con IsNot Nothing Then con.Close()
             handleError("Module", "executeQuery", ex.Message)
             lReturnValue = ""
         End Try
@@ -183,13 +186,15 @@ Module mainmodule
     ''' Like executeQuery, with the ? placeholders of strSql bound in order to values.
     ''' </summary>
     Public Function executeQuery(ByVal strSql As String, ByVal conStrDB As String, ByVal ParamArray values() As Object) As String
+        Dim con As OleDbConnection
         Try
-            Dim con As New OleDbConnection(conStrDB)
+            con = New OleDbConnection(conStrDB)
             con.Open()
             CommandWithParameters(strSql, con, values).ExecuteNonQuery()
             con.Close()
             Return "ok"
         Catch ex As Exception
+            If con IsNot Nothing Then con.Close()
             handleError("Module", "executeQuery", ex.Message)
             Return ""
         End Try
@@ -234,6 +239,7 @@ Module mainmodule
             Dim valueType As OleDbType = OleDbType.VarWChar
             If TypeOf values(i) Is Byte() Then valueType = OleDbType.Binary
             If TypeOf values(i) Is Integer Or TypeOf values(i) Is Long Then valueType = OleDbType.Integer
+            If TypeOf values(i) Is Date Then valueType = OleDbType.Date
             Dim param As New OleDbParameter("p" & i, valueType)
             param.Value = values(i)
             cmd.Parameters.Add(param)
@@ -409,10 +415,11 @@ Module mainmodule
     Public Sub InsertMail(ByVal strSql As String, ByVal conStrDB As String, _
     ByVal HTMLByteArray As Byte(), ByVal TEXTByteArray As Byte())
 
+        Dim con As OleDbConnection
         Try
 
             'we create a connection here because we'll store an object in the state object
-            Dim con As New OleDbConnection(conStrDB)
+            con = New OleDbConnection(conStrDB)
             'we create the command similar to our other examples passing the SQL and Con
             Dim cmd As New OleDbCommand(strSql, con)
             'we create the paramater passing the name and the type
@@ -440,6 +447,7 @@ Module mainmodule
             cmd = Nothing
 
         Catch ex As Exception
+            If con IsNot Nothing Then con.Close()
             handleError("Module", "InsertMail", ex.Message)
         End Try
 
@@ -450,10 +458,11 @@ Module mainmodule
     ''' </summary>
     Public Sub InsertMailM(ByVal strSql As String, ByVal conStrDB As String, ByVal HTMLByteArray As Byte())
 
+        Dim con As OleDbConnection
         Try
 
             'we create a connection here because we'll store an object in the state object
-            Dim con As New OleDbConnection(conStrDB)
+            con = New OleDbConnection(conStrDB)
             'we create the command similar to our other examples passing the SQL and Con
             Dim cmd As New OleDbCommand(strSql, con)
             'we create the paramater passing the name and the type
@@ -475,6 +484,7 @@ Module mainmodule
             cmd = Nothing
 
         Catch ex As Exception
+            If con IsNot Nothing Then con.Close()
             handleError("Module", "InsertMail", ex.Message)
         End Try
 

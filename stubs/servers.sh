@@ -3,8 +3,9 @@
 # - an SMTP server on port 25 of 127.0.0.1 (stubs/smtpd.py) that keeps each message it receives,
 #   byte for byte, in the maildir $SMARTMAIL_MAILDIR (default /tmp/smartmail-mail);
 # - dnsmasq on 127.0.0.1 with MX records: example.test -> localhost (the SMTP server above),
-#   unreachable.test -> 127.0.0.2 (where nothing listens); point the dnsapi stand-in at it with
-#   SMARTMAIL_DNS_SERVER=127.0.0.1;
+#   unreachable.test -> 127.0.0.2 (where nothing listens), fallback.test -> 127.0.0.2 then
+#   localhost, scripted.test -> 127.0.0.3 (where a test may listen) then localhost; point the
+#   dnsapi stand-in at it with SMARTMAIL_DNS_SERVER=127.0.0.1;
 # - cupsd with a cups-pdf queue "PDF" as the default printer (pages land as PDF files).
 # Each is started only when it is not running yet.
 set -u
@@ -18,6 +19,8 @@ fi
 if [ ! -s /tmp/smartmail-dnsmasq.pid ] || ! kill -0 "$(cat /tmp/smartmail-dnsmasq.pid)" 2>/dev/null; then
   dnsmasq --listen-address=127.0.0.1 --bind-interfaces --port=53 --no-resolv --no-hosts \
     --mx-host=example.test,localhost,10 --mx-host=unreachable.test,127.0.0.2,10 \
+    --mx-host=fallback.test,127.0.0.2,10 --mx-host=fallback.test,localhost,20 \
+    --mx-host=scripted.test,127.0.0.3,10 --mx-host=scripted.test,localhost,20 \
     --pid-file=/tmp/smartmail-dnsmasq.pid
 fi
 

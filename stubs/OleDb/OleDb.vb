@@ -8,6 +8,7 @@ Namespace Global.System.Data.OleDb
 
     Public Enum OleDbType
         [Integer] = 3
+        [Date] = 7
         Binary = 128
         VarWChar = 202
     End Enum

@@ -116,6 +116,7 @@ Public Class PrintTests
         TestHelpers.FreshDatabase()
         executeQuery("INSERT INTO tbl_lists (ListName) VALUES ('Customers');", conStr)
         executeQuery("INSERT INTO tbl_ListEntries (list_id, FirstName, LastName, Company, City, Zip, email, Phone, Fax) VALUES (1, 'Ann', 'Lee', 'Acme', 'Paris', '75001', 'ann@example.test', '555-1', '555-2');", conStr)
+        executeQuery("INSERT INTO tbl_ListEntries (list_id, email) VALUES (1, 'nameless@example.test');", conStr)
         InsertMailM("INSERT INTO tbl_templatesMail (templatename, mt, mb, ml, mr, ls, templateCode) VALUES ('Letter', 100, 100, 100, 100, '850|1100', ?);", conStr, ConvertStringToByteArray("x"))
         Using answerer As New DialogAnswerer, main As New frmMain
             main.Show()
@@ -123,7 +124,9 @@ Public Class PrintTests
             Assert.False(main.ButtonP.Enabled)
             main.cmbListsP.SelectedIndex = 1
             main.cmbTemplatesP.SelectedIndex = 1
-            Dim item As ListViewItem = main.ListView7.Items.Cast(Of ListViewItem)().Single()
+            ' An entry without a first name is listed too.
+            Assert.Equal(2, main.ListView7.Items.Count)
+            Dim item As ListViewItem = main.ListView7.Items(0)
             Assert.Equal("Ann|Lee|Acme|||Paris||75001|ann@example.test|555-1|555-2", String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
             item.Selected = True
             main.ButtonP.PerformClick()

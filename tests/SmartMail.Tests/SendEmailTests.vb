@@ -3,8 +3,9 @@ Public Class SendEmailTests
     Private Shared ReadOnly MailDir As String = If(Environment.GetEnvironmentVariable("SMARTMAIL_MAILDIR"), "/tmp/smartmail-mail")
 
     ''' <summary>
-    ''' A list of two entries at example.test (the local SMTP server) and one at unreachable.test,
-    ''' and an HTML template with placeholders.
+    ''' A list of two entries at example.test (the local SMTP server), one at fallback.test (whose
+    ''' first mail host refuses connections, the second is the local server) and one at
+    ''' unreachable.test, and an HTML template with placeholders.
     ''' </summary>
     Private Shared Sub MakeListAndTemplate()
         TestHelpers.FreshDatabase()
@@ -12,14 +13,17 @@ Public Class SendEmailTests
         executeQuery("INSERT INTO tbl_ListEntries (list_id, FirstName, email, City) VALUES (1, 'Ann', 'ann@example.test', 'Paris');", conStr)
         executeQuery("INSERT INTO tbl_ListEntries (list_id, FirstName, email, City) VALUES (1, 'Bob', 'bob@example.test', 'Rome');", conStr)
         executeQuery("INSERT INTO tbl_ListEntries (list_id, FirstName, email, City) VALUES (1, 'Cy', 'cy@unreachable.test', 'Oslo');", conStr)
+        executeQuery("INSERT INTO tbl_ListEntries (list_id, FirstName, email, City) VALUES (1, 'Dan', 'dan@fallback.test', 'Lima');", conStr)
         InsertMail("INSERT INTO tbl_Templates (templateName, templateType, HTML, PlainText, deleted) VALUES ('Offer', 1, ?, ?, 0);", conStr, ConvertStringToByteArray("<p>Dear [firstname] of [city]</p>"), ConvertStringToByteArray("Dear [firstname] of [city]"))
     End Sub
 
     ''' <summary>
     ''' Sends the campaign from the Send Email tab and waits for its record; returns the texts of
-    ''' the messages kept by the local SMTP server for this subject.
+    ''' the messages kept by the local SMTP server for this subject. A control touched from another
+    ''' thread than its own throws meanwhile.
     ''' </summary>
     Private Shared Function SendCampaign(ByVal main As frmMain, ByVal relay As Boolean, ByVal subject As String) As List(Of String)
+        Control.CheckForIllegalCrossThreadCalls = True
         main.TabControl1.SelectedIndex = 4
         main.txtCampaignName.Text = subject
         main.cmbTemplates.SelectedIndex = 1
@@ -37,6 +41,7 @@ Public Class SendEmailTests
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         End While
+        Control.CheckForIllegalCrossThreadCalls = False
         Threading.Thread.Sleep(1000)
         Dim texts As New List(Of String)
         Dim file As String
@@ -55,13 +60,13 @@ Public Class SendEmailTests
         Using answerer As New DialogAnswerer, main As New frmMain
             main.Show()
             Dim texts As List(Of String) = SendCampaign(main, True, subject)
-            Assert.Equal(3, texts.Count)
+            Assert.Equal(4, texts.Count)
             Assert.Contains(texts, Function(t) t.Contains("Dear Ann of Paris"))
             Assert.Contains(texts, Function(t) t.Contains("Dear Bob of Rome"))
             Assert.Contains("Operation Completed!", answerer.Texts)
         End Using
         Dim dv As DataView = TestHelpers.Rows("SELECT campaignname, totalsent, good, bad FROM tbl_campaigns;")
-        Assert.Equal(subject & "|3|3|0", String.Join("|", dv(0).Row.ItemArray))
+        Assert.Equal(subject & "|4|4|0", String.Join("|", dv(0).Row.ItemArray))
     End Sub
 
     <Fact>
@@ -77,9 +82,9 @@ Public Class SendEmailTests
             Using answerer As New DialogAnswerer, main As New frmMain
                 main.Show()
                 Dim texts As List(Of String) = SendCampaign(main, False, subject)
-                Assert.Equal(2, texts.Count)
+                Assert.Equal(3, texts.Count)
                 Dim name As String
-                For Each name In New String() {"Ann of Paris", "Bob of Rome"}
+                For Each name In New String() {"Ann of Paris", "Bob of Rome", "Dan of Lima"}
                     Dim text As String = texts.Single(Function(t) t.Contains("Dear " & name))
                     Dim header As String = text.Substring(0, text.IndexOf(vbCrLf & vbCrLf))
                     Dim body As String = text.Substring(header.Length)
@@ -98,9 +103,70 @@ Public Class SendEmailTests
             Environment.SetEnvironmentVariable("TZ", Nothing)
             TimeZoneInfo.ClearCachedData()
         End Try
-        Assert.Equal("3|2|1", String.Join("|", TestHelpers.Rows("SELECT totalsent, good, bad FROM tbl_campaigns;")(0).Row.ItemArray))
+        Assert.Equal("4|3|1", String.Join("|", TestHelpers.Rows("SELECT totalsent, good, bad FROM tbl_campaigns;")(0).Row.ItemArray))
         Assert.Equal(0, TestHelpers.Rows("SELECT * FROM tbl_ListEntries WHERE email='cy@unreachable.test';").Count)
-        Assert.Equal(2, TestHelpers.Rows("SELECT * FROM tbl_ListEntries;").Count)
+        Assert.Equal(3, TestHelpers.Rows("SELECT * FROM tbl_ListEntries;").Count)
+    End Sub
+
+    ''' <summary>
+    ''' Answers one SMTP session as scripted.test's first mail host (127.0.0.3:25): the greeting
+    ''' in two packets, 354 to DATA, "554" to the command named in reject ("MAIL", or "." for the
+    ''' message) and "250" to the others. Ends with what it was sent.
+    ''' </summary>
+    Private Shared Function ScriptedHost(ByVal reject As String) As Threading.Tasks.Task(Of String)
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Parse("127.0.0.3"), 25)
+        listener.Start()
+        Return Threading.Tasks.Task.Run(Function()
+                                             Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient()
+                                                 listener.Stop()
+                                                 Dim reader As New StreamReader(client.GetStream())
+                                                 Dim writer As New StreamWriter(client.GetStream()) With {.NewLine = vbCrLf, .AutoFlush = True}
+                                                 writer.WriteLine("220-scripted.test")
+                                                 Threading.Thread.Sleep(300)
+                                                 writer.WriteLine("220 ready")
+                                                 Dim seen As New Text.StringBuilder
+                                                 Dim line As String = reader.ReadLine()
+                                                 While line IsNot Nothing And line <> "QUIT"
+                                                     seen.AppendLine(line)
+                                                     If line = "DATA" Then
+                                                         writer.WriteLine("354 go ahead")
+                                                         While line <> "."
+                                                             line = reader.ReadLine()
+                                                             seen.AppendLine(line)
+                                                         End While
+                                                     End If
+                                                     writer.WriteLine(If(line.StartsWith(reject), "554 rejected", "250 ok"))
+                                                     line = reader.ReadLine()
+                                                 End While
+                                                 writer.WriteLine("221 bye")
+                                                 Return seen.ToString()
+                                             End Using
+                                         End Function)
+    End Function
+
+    <Fact>
+    Public Sub TestMessageTakesTheNextHostAfterARefusalAndFailsWhenTheMessageIsRefused()
+        MakeListAndTemplate()
+        Using answerer As New DialogAnswerer, main As New frmMain
+            main.Show()
+            main.TabControl1.SelectedIndex = 4
+            main.txtCampaignName.Text = "Scripted"
+            main.cmbTemplates.SelectedIndex = 1
+            main.txtCompanyName.Text = "Shop"
+            main.txtFromEmail.Text = "shop@example.test"
+            main.txtIP.Text = "example.test"
+            main.txtTestEmail.Text = "eve@scripted.test"
+            ' The first host refuses the sender; the local server, the next host, takes the message.
+            Dim host As Threading.Tasks.Task(Of String) = ScriptedHost("MAIL")
+            main.btnSendTest.PerformClick()
+            Assert.True(host.Wait(10000))
+            ' The first host reads the whole message and refuses it.
+            host = ScriptedHost(".")
+            main.btnSendTest.PerformClick()
+            Assert.True(host.Wait(10000))
+            Assert.Contains("Dear  of ", host.Result)
+            Assert.Equal(New String() {"The test message was sent to eve@scripted.test.", "The test message could not be sent to eve@scripted.test."}, answerer.Texts.ToArray())
+        End Using
     End Sub
 
     <Fact>
@@ -112,6 +178,11 @@ Public Class SendEmailTests
             main.btnSendAll.PerformClick()
             main.btnSendTest.PerformClick()
             Assert.Equal(New String() {"Please enter the campaign subject!", "Please enter the campaign subject!"}, answerer.Texts.ToArray())
+            ' Ctrl+X in a field cuts; it is not the shortcut of File > Exit.
+            main.txtCampaignName.Focus()
+            Dim processCmdKey As Reflection.MethodInfo = GetType(TextBox).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.False(processCmdKey.Invoke(main.txtCampaignName, New Object() {New Message() With {.Msg = &H100, .WParam = New IntPtr(Keys.X)}, Keys.Control Or Keys.X}))
+            Assert.True(main.Visible)
             Assert.Equal("Uryyb, Jbeyq 42!", main.rot13("Hello, World 42!"))
         End Using
     End Sub
