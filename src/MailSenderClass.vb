@@ -129,14 +129,13 @@ Public Class MailSenderClass
 						Try
 							oConnection.Connect(MXRecord, 25) 'SMTP port is 25
 						Catch Ex As Exception
-							TCPtimeouttimer.Stop()
-							TCPtimeouttimer.Close()
 							oConnection.Close()
 							RetVal = "Error: Remote sever not found:" & MXRecord
 							Continue For
+						Finally
+							TCPtimeouttimer.Stop()
+							TCPtimeouttimer.Close()
 						End Try
-						TCPtimeouttimer.Stop()
-						TCPtimeouttimer.Close()
 
 
 						oStream = oConnection.GetStream() 'Gets the stream class for reading
