@@ -80,15 +80,13 @@ Public Class MailSenderClass
 		' Reset on each call, so MResponse holds only the replies from the latest send.
 		strResponse = New StringBuilder
 		Dim drv As DataView
-		Dim i As Integer, counter As Integer = 1, MXcount, intPort As Integer
-		Dim MXRecord As String
-		Dim strEol As String = vbCrLf
+		Dim i As Integer, MXcount As Integer
+		Dim mxHost As String
 		Dim oStream As Net.Sockets.NetworkStream
 		Dim sTemp As String 'Temporary variable that holds the most recent response
 		Dim strTo() As String 'temp holder of email address of type string
-		Dim strMXserver As String
+		Dim strLookUpError As String
 		Dim RetVal As String = "ok"
-		drv = New DataView
 
 		Try
 			' A CR or LF in these values would end the SMTP command line early and let the
@@ -100,7 +98,7 @@ Public Class MailSenderClass
 			' An address without "@" makes strTo(1) throw, which lands in the Catch; with more
 			' than one "@" only the text between the first two is used as the domain.
 			strTo = strToEmail.Split(CChar("@"))
-			drv = MXLookUp(strTo(1).ToUpper.Trim, strMXserver)
+			drv = MXLookUp(strTo(1).ToUpper.Trim, strLookUpError)
 			If drv Is Nothing Then
 				RetVal = "No MX record found"
 			Else
@@ -115,7 +113,7 @@ Public Class MailSenderClass
 					' Hosts are tried in ascending preference; a rejected MAIL FROM or RCPT TO
 					' sends QUIT and moves on to the next host.
 					For i = 0 To MXcount - 1
-						MXRecord = drv.Item(i)(1).ToString
+						mxHost = drv.Item(i)(1).ToString
 						oConnection = New TcpClient()
 
 						oConnection.SendTimeout = SendTimeOut
@@ -127,10 +125,10 @@ Public Class MailSenderClass
 						TCPtimeouttimer.Start()
 						' A failed or timed-out connect moves on to the next host in the list.
 						Try
-							oConnection.Connect(MXRecord, 25) 'SMTP port is 25
+							oConnection.Connect(mxHost, 25) 'SMTP port is 25
 						Catch Ex As Exception
 							oConnection.Close()
-							RetVal = "Error: Remote sever not found:" & MXRecord
+							RetVal = "Error: Remote sever not found:" & mxHost
 							Continue For
 						Finally
 							TCPtimeouttimer.Stop()
@@ -259,9 +257,7 @@ Public Class MailSenderClass
                'Convert to the iso-8859-1 bytes that the message headers declare, to be sent through the TCP socket
                oStream.Write(ByteWrite, 0, ByteWrite.Length)
                'Write to the stream
-               Dim sResponse As String
-               sResponse = GetData(oStream)
-               Return sResponse
+               Return GetData(oStream)
                'Return a response from the server from the GetData procedure
            Catch Ex As Exception
                Return ""
@@ -290,10 +286,8 @@ Public Class MailSenderClass
        End Function
        Private Function TalkToServer(ByVal oStream As NetworkStream, ByVal sToSend As String) As String
            Try
-               Dim sResponse As String
-               sResponse = SendData(oStream, sToSend)
-               'Sends to the SMTP server and saves the response
-               Return sResponse
+               'Sends to the SMTP server and returns the response
+               Return SendData(oStream, sToSend)
            Catch
                Return ""
            End Try
@@ -307,7 +301,6 @@ Public Class MailSenderClass
 		Dim ptrMem As IntPtr = IntPtr.Zero
 		Dim ds As DataSet = New DataSet
 		Dim drv1 As DataView = New DataView
-		Dim drv As DataView = New DataView
            Dim row As DataRow
            Dim strErrorMessage As String = ""
 
@@ -317,7 +310,7 @@ Public Class MailSenderClass
 			.Columns.Add("MXRecord", GetType(System.String))
 		End With
 
-           Dim MXrecord1 As MXRecord
+           Dim dnsRecord As MXRecord
            Dim QueryResultCode As Integer
 		Try
 			QueryResultCode = DnsQuery(domain, QueryTypes.DNS_TYPE_MX, QueryOptions.DNS_QUERY_STANDARD, 0, ptr, 0)
@@ -339,23 +332,23 @@ Public Class MailSenderClass
 					' located in WINDNS.H  The Unmanaged structure contains a union in the RDATA structure at the end.  We create
 					' our own structure below. If you receive System ExecutionEngine exceptions, then your structure
 					' marshaling is not correct.
-					MXrecord1 = Marshal.PtrToStructure(ptrMem, GetType(MXRecord))
-					' 15 is DNS_TYPE_MX; other record types in the list are skipped, but the
-					' chain is still followed through pNext.
-					If MXrecord1.wType <> 15 Then
+					dnsRecord = Marshal.PtrToStructure(ptrMem, GetType(MXRecord))
+					' Other record types in the list are skipped, but the chain is still
+					' followed through pNext.
+					If dnsRecord.wType <> QueryTypes.DNS_TYPE_MX Then
 						'don't record any record that is not MX.. should never happen
 					Else
-						orderID = getIntegerValue(CStr(MXrecord1.wPreference))
+						orderID = dnsRecord.wPreference
 						' DnsQuery_W returns wide strings, which PtrToStringAuto reads as
 						' Unicode on Windows; & "" turns a Nothing result into "".
-						mxHost = Marshal.PtrToStringAuto(MXrecord1.pNameExchange) & ""
+						mxHost = Marshal.PtrToStringAuto(dnsRecord.pNameExchange) & ""
 						row = dt.NewRow()
 						row.Item("Order") = orderID
 						row.Item("MXRecord") = mxHost
 						dt.Rows.Add(row)
 						tot += 1
 					End If
-					ptrMem = MXrecord1.pNext
+					ptrMem = dnsRecord.pNext
 				End While
 				DnsRecordListFree(ptr, 1) ' 1 is DnsFreeRecordList: the records are copied into dt
 				'we have all for MX records in the DataTable 

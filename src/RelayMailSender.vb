@@ -14,7 +14,7 @@ Public Class RelayMailSender
     ''' MResponse holds the exception message.
     ''' </summary>
     Public Function SendMail(ByVal strEmailTo As String, ByVal strNameTo As String, ByVal strEmailFrom As String, ByVal strNameFrom As String, ByVal StrSubject As String, ByVal strMailServer As String, ByVal iHTML As Integer, ByVal altText As String, ByVal htmltext As String) As String
-        Dim tBodyTemp As String, tResponse As String = "ok"
+        Dim tResponse As String = "ok"
         strResponse = ""
         If strEmailTo = "" Then
             tResponse = "Missing destination!"
@@ -24,8 +24,8 @@ Public Class RelayMailSender
             ' <address>.
             If (strNameTo & "") <> "" Then strEmailTo = strNameTo & " <" & strEmailTo & ">"
             If (strNameFrom & "") <> "" Then strEmailFrom = strNameFrom & " <" & strEmailFrom & ">"
-            Dim maily As New MailMessage
-            With maily
+            Dim mail As New MailMessage
+            With mail
                 .To = strEmailTo
                 .From = strEmailFrom
                 .Subject = StrSubject
@@ -33,20 +33,19 @@ Public Class RelayMailSender
                 ' 0 sends altText as plain text. Any other value sends htmltext as HTML.
                 If iHTML = 0 Then
                     .BodyFormat = MailFormat.Text
-                    tBodyTemp = altText
+                    .Body = altText
                 Else
                     .BodyFormat = MailFormat.Html
-                    tBodyTemp = htmltext
+                    .Body = htmltext
                 End If
-                .Body = tBodyTemp
             End With
             ' SmtpServer is a shared static setting, so it is set on every call and applies to all
             ' sends.
             SmtpMail.SmtpServer = strMailServer
             Try
-                SmtpMail.Send(maily)
-            Catch err2 As Exception
-                strResponse = err2.Message
+                SmtpMail.Send(mail)
+            Catch err As Exception
+                strResponse = err.Message
                 tResponse = "Error server caould not relay mail"
             End Try
         End If
