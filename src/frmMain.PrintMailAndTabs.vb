@@ -102,7 +102,7 @@ Partial Public Class frmMain
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnDeleteAll As System.Windows.Forms.Button
     Friend WithEvents btnDeleteRecord As System.Windows.Forms.Button
-    Friend WithEvents btnDleteS As System.Windows.Forms.Button
+    Friend WithEvents btnDeleteSelected As System.Windows.Forms.Button
     Friend WithEvents btnEditRecord As System.Windows.Forms.Button
     Friend WithEvents btnGetIp As System.Windows.Forms.Button
     Friend WithEvents btnSendAll As System.Windows.Forms.Button
@@ -166,12 +166,10 @@ Partial Public Class frmMain
     ''' literal.
     ''' </summary>
     Private Sub btnLabels_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLabels.Click
-        Dim n As Integer
         Dim k As Long
-        Dim strQuery, strContactName As String
+        Dim strQuery As String
         Dim dv As DataView
 
-        n = ListView7.Items.Count
         k = getLongValue(returnSingleRecord("SELECT list_id from tbl_lists where ListName='" & Replace(cmbListsP.Text, "'", "''") & "';", conStr))
         strQuery = "SELECT entry_id,  FirstName, LastName,  Company, Address1, Address2, City, State, Zip FROM tbl_ListEntries " & _
         " WHERE list_id=" & k & ";"
@@ -200,12 +198,10 @@ Partial Public Class frmMain
     ''' Same flow as btnLabels_Click, but it opens the envelope printer form.
     ''' </summary>
     Private Sub btnEnvelopes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnvelopes.Click
-        Dim n As Integer
         Dim k As Long
-        Dim strQuery, strContactName As String
+        Dim strQuery As String
         Dim dv As DataView
 
-        n = ListView7.Items.Count
         k = getLongValue(returnSingleRecord("SELECT list_id from tbl_lists where ListName='" & Replace(cmbListsP.Text, "'", "''") & "';", conStr))
         strQuery = "SELECT entry_id,  FirstName, LastName,  Company, Address1, Address2, City, State, Zip FROM tbl_ListEntries " & _
         " WHERE list_id=" & k & ";"
@@ -270,7 +266,7 @@ Partial Public Class frmMain
     ''' Selects every row first because printMail prints only rows whose Selected flag is set.
     ''' </summary>
     Private Sub btnPrintFull_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintFull.Click
-        Dim lvi As New ListViewItem
+        Dim lvi As ListViewItem
 
         If ListView7.Items.Count > 0 Then
             For Each lvi In ListView7.Items
@@ -319,10 +315,9 @@ Partial Public Class frmMain
         prName = oPrintDialog.PrinterSettings.PrinterName
 
 
-        Dim result As IAsyncResult
         ' printMail runs asynchronously. printMailComplete runs when it ends and turns back on the
         ' controls that disableG turns off here.
-        result = o_MyDelegateP.BeginInvoke(o_MyCallbackP, Nothing)
+        o_MyDelegateP.BeginInvoke(o_MyCallbackP, Nothing)
 
         disableG()
 
@@ -344,10 +339,10 @@ Partial Public Class frmMain
 
     End Sub
     ''' <summary>
-    ''' Fills the mail template with the selected ListView7 rows and prints pPT contacts per page.
+    ''' Fills the mail template with the selected ListView7 rows and prints perPage contacts per page.
     ''' Each contact goes into numbered placeholders such as &lt;firstname_1&gt; and
-    ''' &lt;firstname_2&gt;. A page prints once all pPT slots are filled, and then the template is
-    ''' restored from templateFile for the next page. Example: with pPT = 2, four selected rows
+    ''' &lt;firstname_2&gt;. A page prints once all perPage slots are filled, and then the template is
+    ''' restored from templateText for the next page. Example: with perPage = 2, four selected rows
     ''' print two pages, one after the second row and one after the fourth; a last page that is not
     ''' full prints after the last selected row, with its empty slots blank. Started on a pool
     ''' thread, it runs itself on the form's thread, which owns ListView7, ProgressBar1 and
@@ -356,47 +351,42 @@ Partial Public Class frmMain
     Public Function printMail() As Boolean
         If Me.InvokeRequired Then Return Me.Invoke(o_MyDelegateP)
         Try
-            Dim i, n, p, s, x, z, m1, ki, kj As Integer
-            Dim eml, ema, cma, pma, lsta, cta, sta, ha, name, fax, Email, zip As String
-            Dim opdf As Byte()
-            Dim no As Integer
+            Dim i, p As Integer
+            Dim firstName, company, address1, address2, lastName, city, state, phone, fax, Email, zip As String
+            Dim count As Integer
             Dim ds As DataSet
             Dim strQuery As String
             Dim rows As Integer
 
-            Dim rsz As Array
-            Dim temppl, page_length, page_width, msgTop, msgBot, msgLeft, msgRight, rowc, rowc2, pPT As Integer
-            Dim dW As Double
-            Dim ppS2 As PageSettings
+            Dim sizeParts() As String
+            Dim slot, page_length, page_width, msgTop, msgBot, msgLeft, msgRight, printedRows, selectedRows, perPage As Integer
+            Dim printSettings As PageSettings
             Dim ssc As System.Drawing.Printing.StandardPrintController
-            Dim epage1 As PageSetup
-            Dim pfile, xx, psz, templateFile As String
+            Dim setup As PageSetup
+            Dim pageText, sizeText, templateText As String
             Dim strStreamType As TXTextControl.StringStreamType
-            Dim strSize As Size
-            Dim dH, hrs As Double
+            Dim pageSize As Size
+            Dim printHeight, printWidth As Double
 
 
-            no = ListView7.Items.Count
+            count = ListView7.Items.Count
 
-            pfile = ""
-            If no > 0 Then
+            pageText = ""
+            If count > 0 Then
 
                 'checking how many are selected
-                For i = 0 To no - 1
+                For i = 0 To count - 1
                     If ListView7.Items(i).Selected = True Then
-                        rowc2 += 1
+                        selectedRows += 1
                     End If
                 Next
 
                 ' If nothing is selected, or the list is empty, the run ends with a message
                 ' instead of printing.
-                If rowc2 > 0 Then
-
-                    ' create an instance of the Print Document class [here we use our custom version of the TeXtControl Printer]
-                    Dim sPrinterP As New RichTextPrinter
+                If selectedRows > 0 Then
 
                     ProgressBar1.Minimum = 0
-                    ProgressBar1.Maximum = rowc2
+                    ProgressBar1.Maximum = selectedRows
                     ProgressBar1.Value = 0
                     ProgressBar1.Visible = True
 
@@ -404,7 +394,6 @@ Partial Public Class frmMain
                     ' 5 is the page size as "width|height", and 6 is the template text stored as
                     ' bytes.
                     strQuery = "SELECT templatename,mt, mb, ml, mr, ls, templateCode FROM tbl_templatesMail where templatename='" & Replace(cmbTemplatesP.Text, "'", "''") & "';"
-                    ds = New DataSet
                     ds = returnDataSet(strQuery, conStr)
 
 
@@ -415,12 +404,12 @@ Partial Public Class frmMain
                             msgBot = getIntegerValue(ds.Tables(0).Rows(0).Item(2).ToString)
                             msgLeft = getIntegerValue(ds.Tables(0).Rows(0).Item(3).ToString)
                             msgRight = getIntegerValue(ds.Tables(0).Rows(0).Item(4).ToString)
-                            psz = ds.Tables(0).Rows(0).Item(5).ToString
+                            sizeText = ds.Tables(0).Rows(0).Item(5).ToString
                             If ds.Tables(0).Rows(0).Item(6) IsNot System.DBNull.Value Then
                                 Dim bytes() As Byte = CType(ds.Tables(0).Rows(0).Item(6), Byte())
                                 If bytes IsNot Nothing Then
                                     If bytes.Length > 0 Then
-                                        pfile = ByteArrayToString(bytes) & ""
+                                        pageText = ByteArrayToString(bytes) & ""
                                     End If
                                 End If
                             End If
@@ -428,15 +417,15 @@ Partial Public Class frmMain
                             ' split into exactly two parts, or either part reads as 0. Example:
                             ' "1100|850" gives width 1100 and height 850, which later prints
                             ' landscape.
-                            If psz.Length = 0 Then
+                            If sizeText.Length = 0 Then
                                 page_width = 850
                                 page_length = 1100
 
                             Else
-                                rsz = psz.Split(CChar("|"))
-                                If rsz.Length = 2 Then
-                                    page_width = getIntegerValue(rsz(0).ToString)
-                                    page_length = getIntegerValue(rsz(1).ToString)
+                                sizeParts = sizeText.Split("|"c)
+                                If sizeParts.Length = 2 Then
+                                    page_width = getIntegerValue(sizeParts(0))
+                                    page_length = getIntegerValue(sizeParts(1))
                                 Else
                                     page_width = 850
                                     page_length = 1100
@@ -455,18 +444,18 @@ Partial Public Class frmMain
 
                     ' If no template row is found, or its text is empty, the loop is skipped and
                     ' nothing prints.
-                    If pfile <> "" Then
-                        templateFile = pfile
+                    If pageText <> "" Then
+                        templateText = pageText
                         'start of the table row
-                        temppl = 1
-                        pPT = 1
+                        slot = 1
+                        perPage = 1
                         If rbPTp2.Checked = True Then
-                            pPT = 2
+                            perPage = 2
                         End If
                         If rbPTp4.Checked = True Then
-                            pPT = 4
+                            perPage = 4
                         End If
-                        For p = 0 To no - 1
+                        For p = 0 To count - 1
                             ' Cancel is honoured between rows. The flag is cleared so the next run
                             ' starts normally.
                             Application.DoEvents()
@@ -476,62 +465,62 @@ Partial Public Class frmMain
                                 Exit Function
                             End If
                             If ListView7.Items(p).Selected = True Then
-                                rowc += 1
+                                printedRows += 1
                                 ' Each ListView7 row must carry at least 11 subitems in this
                                 ' order: first name, last name, company, address 1, address 2,
                                 ' city, state, zip, email, phone, fax (as reloadPrintEntries fills them).
-                                eml = ListView7.Items(p).SubItems(0).Text.ToString
-                                lsta = ListView7.Items(p).SubItems(1).Text.ToString
-                                ema = ListView7.Items(p).SubItems(2).Text.ToString
-                                cma = ListView7.Items(p).SubItems(3).Text.ToString
-                                pma = ListView7.Items(p).SubItems(4).Text.ToString
-                                cta = ListView7.Items(p).SubItems(5).Text.ToString
-                                sta = ListView7.Items(p).SubItems(6).Text.ToString
-                                zip = ListView7.Items(p).SubItems(7).Text.ToString
-                                ha = ListView7.Items(p).SubItems(9).Text.ToString
-                                fax = ListView7.Items(p).SubItems(10).Text.ToString
-                                Email = ListView7.Items(p).SubItems(8).Text.ToString
+                                firstName = ListView7.Items(p).SubItems(0).Text
+                                lastName = ListView7.Items(p).SubItems(1).Text
+                                company = ListView7.Items(p).SubItems(2).Text
+                                address1 = ListView7.Items(p).SubItems(3).Text
+                                address2 = ListView7.Items(p).SubItems(4).Text
+                                city = ListView7.Items(p).SubItems(5).Text
+                                state = ListView7.Items(p).SubItems(6).Text
+                                zip = ListView7.Items(p).SubItems(7).Text
+                                phone = ListView7.Items(p).SubItems(9).Text
+                                fax = ListView7.Items(p).SubItems(10).Text
+                                Email = ListView7.Items(p).SubItems(8).Text
 
-                                pfile = pfile.Replace("<firstname_" & temppl & ">", eml)
-                                pfile = pfile.Replace("<lastname_" & temppl & ">", lsta)
-                                pfile = pfile.Replace("<company_" & temppl & ">", ema)
-                                pfile = pfile.Replace("<address1_" & temppl & ">", cma)
+                                pageText = pageText.Replace("<firstname_" & slot & ">", firstName)
+                                pageText = pageText.Replace("<lastname_" & slot & ">", lastName)
+                                pageText = pageText.Replace("<company_" & slot & ">", company)
+                                pageText = pageText.Replace("<address1_" & slot & ">", address1)
                                 ' When the second address line is empty, the RTF line break before
                                 ' its placeholder is removed too, so no blank line is left. The
                                 ' longer pattern must be replaced first, because removing the bare
                                 ' placeholder first would leave the \line behind.
-                                If pma = "" Then
-                                    pfile = pfile.Replace("\line <address2_" & temppl & ">", pma)
-                                    pfile = pfile.Replace("<address2_" & temppl & ">", pma)
+                                If address2 = "" Then
+                                    pageText = pageText.Replace("\line <address2_" & slot & ">", address2)
+                                    pageText = pageText.Replace("<address2_" & slot & ">", address2)
                                 End If
-                                pfile = pfile.Replace("<address2_" & temppl & ">", pma)
-                                pfile = pfile.Replace("<city_" & temppl & ">", cta)
-                                pfile = pfile.Replace("<state_" & temppl & ">", sta)
-                                pfile = pfile.Replace("<zip_" & temppl & ">", zip)
+                                pageText = pageText.Replace("<address2_" & slot & ">", address2)
+                                pageText = pageText.Replace("<city_" & slot & ">", city)
+                                pageText = pageText.Replace("<state_" & slot & ">", state)
+                                pageText = pageText.Replace("<zip_" & slot & ">", zip)
                                 ' These placeholders have no slot number, so every occurrence is
                                 ' filled by the first contact placed on the page. Later contacts
                                 ' on the same page find none left.
-                                pfile = pfile.Replace("<phone>", ha)
-                                pfile = pfile.Replace("<fax>", fax)
-                                pfile = pfile.Replace("<email>", Email)
+                                pageText = pageText.Replace("<phone>", phone)
+                                pageText = pageText.Replace("<fax>", fax)
+                                pageText = pageText.Replace("<email>", Email)
 
-                                temppl = temppl + 1
+                                slot = slot + 1
 
-                                ' Example with pPT = 4: slots 1 to 4 are filled, temppl reaches 5,
+                                ' Example with perPage = 4: slots 1 to 4 are filled, slot reaches 5,
                                 ' and the page prints; so does the last selected row's page.
-                                If temppl > pPT Or rowc = rowc2 Then
-                                    If temppl <= pPT Then pfile = System.Text.RegularExpressions.Regex.Replace(pfile, "<(firstname|lastname|company|address1|address2|city|state|zip)_[" & temppl & "-" & pPT & "]>", "")
+                                If slot > perPage Or printedRows = selectedRows Then
+                                    If slot <= perPage Then pageText = System.Text.RegularExpressions.Regex.Replace(pageText, "<(firstname|lastname|company|address1|address2|city|state|zip)_[" & slot & "-" & perPage & "]>", "")
                                     'load page here
                                     strStreamType = StringStreamType.RichTextFormat
-                                    TextControl2.Load(pfile, strStreamType)
+                                    TextControl2.Load(pageText, strStreamType)
 
-                                    strSize.Width = page_width
-                                    strSize.Height = page_length
+                                    pageSize.Width = page_width
+                                    pageSize.Height = page_length
                                     TextControl2.PageMargins.Top = msgTop
                                     TextControl2.PageMargins.Bottom = msgBot
                                     TextControl2.PageMargins.Left = msgLeft
                                     TextControl2.PageMargins.Right = msgRight
-                                    TextControl2.PageSize = strSize
+                                    TextControl2.PageSize = pageSize
                                     ' create the controller that the print engine will use 
                                     ' [a simple high-quality controller]
                                     ssc = New System.Drawing.Printing.StandardPrintController()
@@ -539,50 +528,45 @@ Partial Public Class frmMain
                                     PrintDocument2.PrintController = ssc
                                     ' setup the pages to the page size and
                                     ' margins like in the WYSIWYG presentation
-                                    hrs = TextControl2.PageSize.Width
-                                    dH = TextControl2.PageSize.Height
-                                    ppS2 = New PageSettings
-                                    ' ppS2 is the document's own DefaultPageSettings object. The
+                                    printWidth = TextControl2.PageSize.Width
+                                    printHeight = TextControl2.PageSize.Height
+                                    ' printSettings is the document's own DefaultPageSettings object. The
                                     ' orientation, margins and paper size set below therefore stay
                                     ' on PrintDocument2 for the following pages too.
-                                    ppS2 = PrintDocument2.DefaultPageSettings
+                                    printSettings = PrintDocument2.DefaultPageSettings
                                     ' A page wider than it is tall prints landscape, any other
                                     ' portrait.
-                                    If hrs > dH Then
-                                        ppS2.Landscape = True
+                                    If printWidth > printHeight Then
+                                        printSettings.Landscape = True
                                     Else
-                                        ppS2.Landscape = False
+                                        printSettings.Landscape = False
                                     End If
 
 
-                                    ppS2.Margins.Top = TextControl2.PageMargins.Top
-                                    ppS2.Margins.Bottom = TextControl2.PageMargins.Bottom
-                                    ppS2.Margins.Left = TextControl2.PageMargins.Left
-                                    ppS2.Margins.Right = TextControl2.PageMargins.Right
+                                    printSettings.Margins.Top = TextControl2.PageMargins.Top
+                                    printSettings.Margins.Bottom = TextControl2.PageMargins.Bottom
+                                    printSettings.Margins.Left = TextControl2.PageMargins.Left
+                                    printSettings.Margins.Right = TextControl2.PageMargins.Right
 
                                     ' setting the page size and orientation
 
                                     ' setting a page size type not supported by Microsoft
-                                    epage1 = New PageSetup
+                                    setup = New PageSetup
 
-                                    ppS2.PaperSize = epage1.GetTxPaperSize(TextControl2.PageSize, ppS2.Landscape)
+                                    printSettings.PaperSize = setup.GetTxPaperSize(TextControl2.PageSize, printSettings.Landscape)
 
-                                    ppS2.PrinterSettings.PrinterName = PrintDocument2.PrinterSettings.PrinterName
-
-                                    Dim k1 As String
-                                    k1 = PrintDocument2.PrinterSettings.PrinterName & "=" & PrintDocument2.DefaultPageSettings.PaperSize.Height & " = " & PrintDocument2.DefaultPageSettings.PaperSize.Width
-
+                                    printSettings.PrinterSettings.PrinterName = PrintDocument2.PrinterSettings.PrinterName
 
                                     TextControl2.Print(PrintDocument2)
 
 
-                                    ProgressBar1.Increment(pPT)
+                                    ProgressBar1.Increment(perPage)
                                     ProgressBar1.Focus()
                                     ProgressBar1.Refresh()
                                     ' Reset for the next page: slot numbering restarts at 1 and
                                     ' the placeholders come back from the unfilled template.
-                                    temppl = 1
-                                    pfile = templateFile
+                                    slot = 1
+                                    pageText = templateText
                                 End If
                             End If
                         Next
@@ -620,11 +604,9 @@ Partial Public Class frmMain
             Me.BeginInvoke(o_MyCallbackP, ar)
             Exit Sub
         End If
-        Dim bSuccess As Boolean
-        Dim nr, nc As Integer
         Try
             Dim caller As printMailDelegate = DirectCast(ar, System.Runtime.Remoting.Messaging.AsyncResult).AsyncDelegate
-            bSuccess = caller.EndInvoke(ar)
+            caller.EndInvoke(ar)
             Me.ProgressBar1.Value = 0
             stopPrinting = False
 

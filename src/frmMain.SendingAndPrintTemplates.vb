@@ -18,9 +18,9 @@ Partial Public Class frmMain
             Dim pBoundary As String = Now.ToFileTime
             Dim pBoundary2, strBound As String
 
-            Dim prStr As Process = Process.GetCurrentProcess()
-            Dim strPassword As String = prStr.Id.ToString
-            strBound = rot13(strPassword)
+            Dim currentProcess As Process = Process.GetCurrentProcess()
+            Dim strProcessId As String = currentProcess.Id.ToString
+            strBound = rot13(strProcessId)
             Dim mDate As Date = Date.Now
             ' Only the offset needs a separate format. With "zzz", "+02:00" becomes "+0200" once
             ' the colon is dropped.
@@ -31,8 +31,8 @@ Partial Public Class frmMain
             Dim strMessageID As String
             ' Message-ID is the file time followed by the process id, so two messages built within
             ' the same tick by one process get the same ID.
-            strMessageID = pBoundary & strPassword
-            boundPre = "000" & pBoundary & "_00" & strPassword & "_" & rot13(pBoundary2) & strBound
+            strMessageID = pBoundary & strProcessId
+            boundPre = "000" & pBoundary & "_00" & strProcessId & "_" & rot13(pBoundary2) & strBound
 
 
             Dim strDate As String = strDate1 & " " & strDate2
@@ -250,7 +250,7 @@ Partial Public Class frmMain
         Me.Cursor = Cursors.Arrow
     End Sub
 
-    Private Sub btnDleteS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDleteS.Click
+    Private Sub btnDeleteSelected_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteSelected.Click
         Cursor = Cursors.WaitCursor
         Try
             Dim tid As Long, query As String
@@ -279,7 +279,7 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow
-            handleError(Me.Name, "btnDleteS_Click", ex.Message)
+            handleError(Me.Name, "btnDeleteSelected_Click", ex.Message)
         End Try
         Me.Cursor = Cursors.Arrow
     End Sub
@@ -293,10 +293,9 @@ Partial Public Class frmMain
             Me.BeginInvoke(New AsyncCallback(AddressOf SendEmailsComplete), ar)
             Exit Sub
         End If
-        Dim ret As Boolean
         Dim good, bad As Integer
         Dim ad As SendEmailsDelegate = DirectCast(ar, AsyncResult).AsyncDelegate
-        ret = ad.EndInvoke(good, bad, ar)
+        ad.EndInvoke(good, bad, ar)
         Me.Cursor = Cursors.Arrow
 
 
@@ -324,7 +323,7 @@ Partial Public Class frmMain
         MsgBox("Operation Completed!", MsgBoxStyle.Information, "Smart Mailer 1.0")
         If GroupBox3.Enabled = True Then
             btnDeleteAll.Enabled = True
-            btnDleteS.Enabled = True
+            btnDeleteSelected.Enabled = True
         End If
         GroupBox1.Enabled = True
         GroupM1.Enabled = True
@@ -384,8 +383,7 @@ Partial Public Class frmMain
             If template_id > 0 Then
                 Dim query As String
                 query = "SELECT templatename, mt, mb, ml, mr, ls, templateCode FROM tbl_templatesMail where template_id=" & template_id & ";"
-                Dim ds As New DataSet
-                ds = returnDataSet(query, conStr)
+                Dim ds As DataSet = returnDataSet(query, conStr)
                 Dim cont As Integer = ds.Tables(0).Rows.Count
 
 
@@ -404,12 +402,10 @@ Partial Public Class frmMain
 
                             If myVal Is Nothing = False Then
                                 If myVal.Length > 0 Then
-                                    Dim html As String
+                                    Dim rtf As String
 
-                                    html = ByteArrayToString(myVal)
-                                    ' The stored bytes are loaded as rich text format, whatever
-                                    ' the variable name says.
-                                    TextControl1.Load(html, TXTextControl.StringStreamType.RichTextFormat)
+                                    rtf = ByteArrayToString(myVal)
+                                    TextControl1.Load(rtf, TXTextControl.StringStreamType.RichTextFormat)
 
                                 End If
                             End If
@@ -426,14 +422,14 @@ Partial Public Class frmMain
                             mWidth = 850
                             mHeight = 1100
                         Else
-                            mWidth = getIntegerValue(mArr(0).ToString)
-                            mHeight = getIntegerValue(mArr(1).ToString)
+                            mWidth = getIntegerValue(mArr(0))
+                            mHeight = getIntegerValue(mArr(1))
                         End If
 
                         Dim mSize As New System.Drawing.Size
 
-                        mSize.Width = getIntegerValue(mWidth)
-                        mSize.Height = getIntegerValue(mHeight)
+                        mSize.Width = mWidth
+                        mSize.Height = mHeight
 
                         TextControl1.PageMargins.Top = getIntegerValue(m_margin_top)
                         TextControl1.PageMargins.Bottom = getIntegerValue(m_margin_bottom)
@@ -465,7 +461,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ListView6_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView6.LostFocus
+    Private Sub ListView6_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView6.LostFocus
         Me.Cursor = Cursors.Arrow
     End Sub
 
@@ -518,8 +514,7 @@ Partial Public Class frmMain
             ' list.
             cmbListsP.Items.Add("Select a mailing list to print to")
             Dim query As String = "SELECT ListName FROM tbl_lists order by ListName;"
-            Dim dv As New DataView
-            dv = returnDataView(query, conStr)
+            Dim dv As DataView = returnDataView(query, conStr)
             Dim count As Integer = dv.Count
             Dim i As Integer
 
@@ -546,8 +541,7 @@ Partial Public Class frmMain
 
             cmbTemplatesP.Items.Add("Select a template to use")
             Dim query As String = "SELECT  templateName FROM tbl_templatesMail   ORDER BY templateName;"
-            Dim dv As New DataView
-            dv = returnDataView(query, conStr)
+            Dim dv As DataView = returnDataView(query, conStr)
             Dim count As Integer = dv.Count
             Dim i As Integer
 
@@ -616,8 +610,7 @@ Partial Public Class frmMain
             ' so the indexes below follow this query only.
             query = "SELECT entry_id,  FirstName, LastName, Company, Address1, Address2, City, State, Zip, email, Phone, Fax "
             query += "FROM tbl_ListEntries  WHERE list_id=" & listId & ";"
-            Dim dv As New DataView
-            dv = returnDataView(query, conStr)
+            Dim dv As DataView = returnDataView(query, conStr)
             Dim count As Integer = dv.Count
             Dim i As Integer
 

@@ -43,7 +43,7 @@ Partial Public Class frmMain
 		Me.btnCancel = New System.Windows.Forms.Button
 		Me.Label8 = New System.Windows.Forms.Label
 		Me.GroupBox3 = New System.Windows.Forms.GroupBox
-		Me.btnDleteS = New System.Windows.Forms.Button
+		Me.btnDeleteSelected = New System.Windows.Forms.Button
 		Me.btnDeleteAll = New System.Windows.Forms.Button
 		Me.ListView5 = New System.Windows.Forms.ListView
 		Me.GroupBox1 = New System.Windows.Forms.GroupBox
@@ -391,7 +391,7 @@ Partial Public Class frmMain
 		'
 		'GroupBox3
 		'
-		Me.GroupBox3.Controls.Add(Me.btnDleteS)
+		Me.GroupBox3.Controls.Add(Me.btnDeleteSelected)
 		Me.GroupBox3.Controls.Add(Me.btnDeleteAll)
 		Me.GroupBox3.Controls.Add(Me.ListView5)
 		Me.GroupBox3.Enabled = False
@@ -402,13 +402,13 @@ Partial Public Class frmMain
 		Me.GroupBox3.TabStop = False
 		Me.GroupBox3.Text = "Bad Email Addresses"
 		'
-		'btnDleteS
+		'btnDeleteSelected
 		'
-		Me.btnDleteS.Location = New System.Drawing.Point(120, 256)
-		Me.btnDleteS.Name = "btnDleteS"
-		Me.btnDleteS.Size = New System.Drawing.Size(104, 24)
-		Me.btnDleteS.TabIndex = 17
-		Me.btnDleteS.Text = "Delete Selected"
+		Me.btnDeleteSelected.Location = New System.Drawing.Point(120, 256)
+		Me.btnDeleteSelected.Name = "btnDeleteSelected"
+		Me.btnDeleteSelected.Size = New System.Drawing.Size(104, 24)
+		Me.btnDeleteSelected.TabIndex = 17
+		Me.btnDeleteSelected.Text = "Delete Selected"
 		'
 		'btnDeleteAll
 		'

@@ -97,7 +97,7 @@ Public Class SendEmailTests
                 Next
                 Assert.Equal("cy@unreachable.test", main.ListView5.Items.Cast(Of ListViewItem)().Single().Text)
                 main.ListView5.Items(0).Selected = True
-                main.btnDleteS.PerformClick()
+                main.btnDeleteSelected.PerformClick()
             End Using
         Finally
             Environment.SetEnvironmentVariable("TZ", Nothing)
