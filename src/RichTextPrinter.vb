@@ -90,10 +90,10 @@ Public Class RichTextPrinter
         pd = New System.Drawing.Printing.PrintDocument()
         Dim ps As New System.Drawing.Printing.PageSettings
         ps.Landscape = boolLandscape
-        ps.Margins.Top = Integer.Parse(top)
-        ps.Margins.Bottom = Integer.Parse(bottom)
-        ps.Margins.Left = Integer.Parse(left)
-        ps.Margins.Right = Integer.Parse(right)
+        ps.Margins.Top = top
+        ps.Margins.Bottom = bottom
+        ps.Margins.Left = left
+        ps.Margins.Right = right
         pd.DefaultPageSettings = ps
 
         'Specify the printer to user

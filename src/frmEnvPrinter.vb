@@ -207,7 +207,7 @@ Public Class frmEnvPrinter
         Return myEntry
     End Function
 
-    Private Sub frmLabelPrinter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEnvPrinter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The first font comes from Label1, and the layout starts as Normal.
             ft = Label1.Font
@@ -215,7 +215,7 @@ Public Class frmEnvPrinter
             RadioButton1.Checked = True
 
         Catch ex As Exception
-            handleError(ex.Message & "|-|" & Me.Name & ":frmLabelPrinter_Load")
+            handleError(ex.Message & "|-|" & Me.Name & ":frmEnvPrinter_Load")
         End Try
     End Sub
 
@@ -267,7 +267,7 @@ Public Class frmEnvPrinter
         End Try
     End Sub
 
-    Private Sub frmLabels_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmEnvPrinter_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' The form reference is cleared, so the next opening builds a new form.
         P_frmEnvPrinter = Nothing
     End Sub
@@ -283,7 +283,7 @@ Public Class frmEnvPrinter
         disableG()
         ' PrintEnvelopes is started on a pool thread. The controls stay disabled until
         ' PrintEnvelopesComplete calls enableG.
-        Dim ar As IAsyncResult = o_MyDelegate.BeginInvoke(o_MyCallback, Nothing)
+        o_MyDelegate.BeginInvoke(o_MyCallback, Nothing)
     End Sub
 
     ''' <summary>
@@ -365,7 +365,7 @@ Public Class frmEnvPrinter
         End If
         Try
             Dim d As PrintEnvelopesDelegate = CType(CType(ar, AsyncResult).AsyncDelegate, PrintEnvelopesDelegate)
-            Dim r As Boolean = d.EndInvoke(ar)
+            d.EndInvoke(ar)
 
             Me.Cursor = System.Windows.Forms.Cursors.Arrow
         Catch ex As Exception

@@ -21,7 +21,6 @@ Public Class frmLabelPrinter
 		End If
 
 		Dim r As String
-		Dim i As Integer
 		Dim prnCount As Integer = PrinterSettings.InstalledPrinters.Count
 		Dim RowsPage As Integer
 		Dim iNums As Integer
@@ -41,7 +40,7 @@ Public Class frmLabelPrinter
 					Dim m As Integer, n As Integer
 					Dim strE As String
 					For m = 0 To 0
-						ArrayList1.Clear()
+						labelTexts.Clear()
 						Dim l1 As Integer = (m * RowsPage)
 						Dim l2 As Integer = (m * RowsPage + RowsPage - 1)
 						Dim p As Integer
@@ -54,11 +53,11 @@ Public Class frmLabelPrinter
 							strE = strE & setEntry(vbNewLine, dvQ.Item(p).Item(5).ToString & "", "")
 							strE = strE & setEntry(vbNewLine, dvQ.Item(p).Item(6).ToString & ", " & _
 							  dvQ.Item(p).Item(7).ToString & " " & dvQ.Item(p).Item(8).ToString, "")
-							ArrayList1.Add(strE)
+							labelTexts.Add(strE)
 						Next
 					Next
 				Else
-					ArrayList1.Clear()
+					labelTexts.Clear()
 					Dim strE As String
 					Dim i4 As Integer
 					For i4 = 0 To rCount - 1
@@ -69,7 +68,7 @@ Public Class frmLabelPrinter
 						strE = strE & setEntry(vbNewLine, dvQ.Item(i4).Item(5).ToString & "", "")
 						strE = strE & setEntry(vbNewLine, dvQ.Item(i4).Item(6).ToString & ", " & _
 						  dvQ.Item(i4).Item(7).ToString & " " & dvQ.Item(i4).Item(8).ToString, "")
-						ArrayList1.Add(strE)
+						labelTexts.Add(strE)
 					Next
 				End If
 			End If
@@ -212,7 +211,7 @@ Public Class frmLabelPrinter
 	End Sub
 
 	''' <summary>
-	''' Draws one sheet of Columns x Rows labels from ArrayList1. SetVariables must have run
+	''' Draws one sheet of Columns x Rows labels from labelTexts. SetVariables must have run
 	''' first to set the geometry.
 	''' </summary>
 	Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
@@ -229,25 +228,22 @@ Public Class frmLabelPrinter
 			For j = 0 To Rows - 1
 				VLine(j) = marginTop + labelH * j + marginH * j
 			Next
-			Dim BackPen As New Drawing.Pen(clr)
 			Dim backBrush As New SolidBrush(clr)
 			Dim cnt As Integer
-			Dim eCount As Integer = ArrayList1.Count
+			Dim eCount As Integer = labelTexts.Count
 			' Cells fill left to right, then down, in the order entries were added. Cells past
-			' the end of ArrayList1 stay blank.
+			' the end of labelTexts stay blank.
 			For L = 0 To Rows - 1
 				For k = 0 To Columns - 1
 					Dim rf As RectangleF = New System.Drawing.RectangleF(HLine(k) + lPaddingL, VLine(L) + lPaddingT, labelW - lPaddingL - lPaddingR, labelH - lPaddingT - lPaddingB)
-					Dim rfNew As RectangleF = rf
 					If cnt < eCount Then
-						Dim lText As String = ArrayList1.Item(cnt).ToString
-						' DrawString wraps the text within rfNew.
-						e.Graphics.DrawString(lText, ft, backBrush, rfNew)
+						Dim lText As String = labelTexts.Item(cnt).ToString
+						' DrawString wraps the text within rf.
+						e.Graphics.DrawString(lText, ft, backBrush, rf)
 					End If
 					cnt = cnt + 1
 				Next
 			Next
-			BackPen.Dispose()
 			backBrush.Dispose()
 		Catch ex As Exception
 			handleError(ex.Message & "|-|" & Me.Name & ":PrintDocument1_PrintPage")
@@ -326,9 +322,8 @@ Public Class frmLabelPrinter
 		Try
 			cmbLblType.Items.Clear()
 			arrIds.Clear()
-			Dim dvL As New System.Data.DataView
 			Dim strId, strName As String
-			dvL = returnDataView("SELECT id, name FROM tbl_labels", conStr)
+			Dim dvL As System.Data.DataView = returnDataView("SELECT id, name FROM tbl_labels", conStr)
 			If Not dvL Is Nothing Then
 				Dim cnt As Integer = dvL.Count
 				If cnt > 0 Then
@@ -361,8 +356,7 @@ Public Class frmLabelPrinter
 
 	Public Function formatOldDatabase() As String
 		Try
-			Dim dvx As New System.Data.DataView
-			dvx = returnDataView("SELECT id, name,  mt, mb, ml, mr, pl,pr,pt,pb,vs,hs,prows,pcolumns,pw,ph,landscape FROM tbl_labels", conStr)
+			Dim dvx As System.Data.DataView = returnDataView("SELECT id, name,  mt, mb, ml, mr, pl,pr,pt,pb,vs,hs,prows,pcolumns,pw,ph,landscape FROM tbl_labels", conStr)
 			' When the full-column query returns Nothing, the table is rebuilt from scratch
 			' and any rows it held are lost.
 			If dvx Is Nothing Then
@@ -457,11 +451,11 @@ Public Class frmLabelPrinter
 		End Try
 	End Sub
 
-	Private Sub frmLabels_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+	Private Sub frmLabelPrinter_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 		P_frmLabelPrinter = Nothing
 	End Sub
 
-	Dim ArrayList1 As New ArrayList
+	Dim labelTexts As New ArrayList
 
 	Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
 		If boolDemo Then
@@ -471,7 +465,6 @@ Public Class frmLabelPrinter
 
 		Dim prnCount As Integer
 		Dim r As String
-		Dim i As Integer
 		Try
 			prnCount = PrinterSettings.InstalledPrinters.Count
 			If prnCount = 0 Then
@@ -512,7 +505,7 @@ Public Class frmLabelPrinter
 						Dim j, k As Integer
 						Dim strE As String
 						For j = 0 To iNums - 1
-							ArrayList1.Clear()
+							labelTexts.Clear()
 							Dim L1 As Integer = (j * RowsPage)
 							Dim L2 As Integer = (j * RowsPage + RowsPage - 1)
 							Dim l As Integer
@@ -531,15 +524,15 @@ Public Class frmLabelPrinter
 								' fields are blank.
 								strE = strE & setEntry(vbNewLine, dvQ.Item(l).Item(6).ToString & ", " & _
 								  dvQ.Item(l).Item(7).ToString & " " & dvQ.Item(l).Item(8).ToString, "")
-								ArrayList1.Add(strE)
+								labelTexts.Add(strE)
 							Next
 							' PrintPage never sets HasMorePages, so each Print call produces
-							' one sheet from whatever ArrayList1 holds. The list must be
+							' one sheet from whatever labelTexts holds. The list must be
 							' refilled before every call.
 							PrintDocument1.Print()
 						Next
 					Else
-						ArrayList1.Clear()
+						labelTexts.Clear()
 						Dim strE As String
 						Dim p As Integer
 						For p = 0 To rCount - 1
@@ -550,7 +543,7 @@ Public Class frmLabelPrinter
 							strE = strE & setEntry(vbNewLine, dvQ.Item(p).Item(5).ToString & "", "")
 							strE = strE & setEntry(vbNewLine, dvQ.Item(p).Item(6).ToString & ", " & _
 							  dvQ.Item(p).Item(7).ToString & " " & dvQ.Item(p).Item(8).ToString, "")
-							ArrayList1.Add(strE)
+							labelTexts.Add(strE)
 						Next
 						PrintDocument1.Print()
 					End If
@@ -585,8 +578,7 @@ Public Class frmLabelPrinter
 			" name, " & _
 			" mt, mb, ml, mr, pl,pr,pt,pb,vs,hs,prows,pcolumns,pw,ph,landscape FROM tbl_labels" & _
 			" where id=" & CInt(strId).ToString
-			Dim dvL As New System.Data.DataView
-			dvL = returnDataView(strQuery, conStr)
+			Dim dvL As System.Data.DataView = returnDataView(strQuery, conStr)
 			If dvL Is Nothing = False Then
 				strName = dvL.Item(0).Item(0).ToString
 				strMt = dvL.Item(0).Item(1).ToString
@@ -616,9 +608,9 @@ Public Class frmLabelPrinter
 				' Landscape is stored as the string "True" or "False". Any other stored value
 				' counts as portrait.
 				If strLand.ToLower = "true" Then
-					Landscape = CType(True, String)
+					Landscape = "True"
 				Else
-					Landscape = CType(False, String)
+					Landscape = "False"
 				End If
 
 				' setting values into form values
