@@ -33,7 +33,6 @@ Public Class frmEditList
             strSQL = "SELECT ListName,list_id FROM tbl_lists  " & _
                      " order by ListName;"
 
-            dvListsMain = New DataView
             dvListsMain = returnDataView(strSQL, conStr)
             i = dvListsMain.Count
 
@@ -67,7 +66,7 @@ Public Class frmEditList
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim lngAlreadyExists As Long
-        Dim message As String
+        Dim listName As String
         Dim strSQL As String
         Try
 
@@ -77,12 +76,12 @@ Public Class frmEditList
                     Me.Cursor = Cursors.Arrow
                     Exit Sub
                 End If
-                message = cmbLists.Text
+                listName = cmbLists.Text
             Else
-                message = txtListName.Text
+                listName = txtListName.Text
             End If
 
-            If message = "" Then
+            If listName = "" Then
                 MsgBox("Missing list name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
                 Me.Cursor = Cursors.Arrow
 
@@ -95,7 +94,7 @@ Public Class frmEditList
             End If
             ' The list being edited is excluded, so saving under its own name renames rather than
             ' merging into itself. Single quotes are doubled for the SQL literal.
-            strSQL = "SELECT List_id FROM tbl_lists where listName='" & message.Replace("'", "''") & "' and list_id<>" & mlist_id & ";"
+            strSQL = "SELECT List_id FROM tbl_lists where listName='" & listName.Replace("'", "''") & "' and list_id<>" & mlist_id & ";"
             lngAlreadyExists = getLongValue(returnSingleRecord(strSQL, conStr))
 
             ' These flags are set before either branch, so both rename and merge set them.
@@ -105,7 +104,7 @@ Public Class frmEditList
             ' Zero means no other list has this name, so the list is renamed in place. A typed
             ' name that matches another list is merged just like a name picked from the combo.
             If lngAlreadyExists = 0 Then
-                strSQL = "UPDATE tbl_lists set ListName='" & message.Replace("'", "''") & "' where list_id=" & mlist_id & ";"
+                strSQL = "UPDATE tbl_lists set ListName='" & listName.Replace("'", "''") & "' where list_id=" & mlist_id & ";"
                 executeQuery(strSQL, conStr)
                 Me.Close()
             Else
@@ -128,7 +127,7 @@ Public Class frmEditList
         Dim dvListEntries As DataView
         Dim i As Integer
         Dim ii As Integer
-        Dim email_id As String
+        Dim entryId As String
         Dim strEmail As String
         Dim strSQL As String
         Try
@@ -136,13 +135,11 @@ Public Class frmEditList
             strSQL = "SELECT entry_id, email" & _
                      " FROM tbl_ListEntries " & _
                      " WHERE list_id=" & mlist_id & ";"
-            dvListEntries = New DataView
             dvListEntries = returnDataView(strSQL, conStr)
             i = dvListEntries.Count
             If i > 0 Then
                 For ii = 0 To i - 1
-                    ' This holds entry_id, not an address.
-                    email_id = dvListEntries.Item(ii)(0).ToString
+                    entryId = dvListEntries.Item(ii)(0).ToString
                     strEmail = dvListEntries.Item(ii)(1).ToString
 
                     ' Entries moved earlier in this loop already count here. If the source holds
@@ -151,9 +148,9 @@ Public Class frmEditList
                     strSQL = "SELECT Count(entry_id) FROM tbl_ListEntries where list_id=" & lngExistingId & " and  email='" & strEmail.Replace("'", "''") & "';"
                     intExists = getIntegerValue(returnSingleRecord(strSQL, conStr))
                     If intExists = 0 Then
-                        strSQL = "UPDATE tbl_ListEntries set list_id=" & lngExistingId & " where entry_id=" & email_id
+                        strSQL = "UPDATE tbl_ListEntries set list_id=" & lngExistingId & " where entry_id=" & entryId
                     Else
-                        strSQL = "DELETE from tbl_ListEntries where entry_id=" & email_id
+                        strSQL = "DELETE from tbl_ListEntries where entry_id=" & entryId
                     End If
                     executeQuery(strSQL, conStr)
                 Next

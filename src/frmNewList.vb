@@ -13,12 +13,12 @@ Public Class frmNewList
 
     ''' <summary>
     ''' Creates a list only when its name is not already in tbl_lists. An empty name is rejected,
-    ''' and a k of 0 from the lookup is taken to mean no list has that name.
+    ''' and an existingId of 0 from the lookup is taken to mean no list has that name.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             Dim listName As String
-            Dim k As Long
+            Dim existingId As Long
             Dim strQuery As String
 
             listName = txtListName.Text
@@ -30,9 +30,9 @@ Public Class frmNewList
             End If
 
             strQuery = "SELECT List_id FROM tbl_lists where listName='" & Replace(listName, "'", "''") & "';"
-            k = getLongValue(returnSingleRecord(strQuery, conStr))
+            existingId = getLongValue(returnSingleRecord(strQuery, conStr))
 
-            If k = 0 Then
+            If existingId = 0 Then
                 strQuery = "INSERT INTO tbl_lists (ListName) values ('" & Replace(listName, "'", "''") & "');"
                 executeQuery(strQuery, conStr)
                 ' These flags tell the other screens to reload their lists and entries after the

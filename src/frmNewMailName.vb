@@ -26,43 +26,43 @@ Public Class frmNewMailName
                 Return
             End If
             Dim olderTemplate_Id As Long = checkName(strName)
-            Dim ow As Integer = 0
+            Dim overwrite As Integer = 0
             If olderTemplate_Id > 0 Then
                 If MsgBox("This template already exists! Do you want to overwrite it?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
-                    ow = 1
+                    overwrite = 1
                 Else
                     Return
                 End If
             End If
-            Dim imageData() As Byte = ConvertStringToByteArray(templateCode)
+            Dim templateBytes() As Byte = ConvertStringToByteArray(templateCode)
             ' 3145728 bytes is 3 × 1024 × 1024, the 3MB in the message.
-            If imageData.Length > 3145728 Then
+            If templateBytes.Length > 3145728 Then
                 MsgBox("This template is bigger than the allowed size - 3MB", MsgBoxStyle.Critical, "Smart Mailer 1.0")
                 Return
             End If
-            Dim Sql2 As String = ""
+            Dim deleteSql As String = ""
             Dim Sql As String = ""
             ' A new template with no clash is inserted, an existing one with no clash updates its
             ' own row, and a confirmed clash updates the clashing row.
-            If ow = 0 And Mtemplate_Id = 0 Then
+            If overwrite = 0 And Mtemplate_Id = 0 Then
                 Sql = "INSERT INTO  tbl_templatesMail (templatename, mt, mb, ml, mr, ls, templateCode)"
                 ' Single quotes are doubled for the SQL literals, and the template bytes go
                 ' through the ? placeholder.
                 Sql = Sql & " values ('" & strName.Replace("'", "''") & "'," & mt & "," & mb & "," & ml & "," & mr & ",'" & ls.Replace("'", "''") & "',?);"
             Else
-                If ow = 0 And Mtemplate_Id > 0 Then
+                If overwrite = 0 And Mtemplate_Id > 0 Then
                     Sql = "UPDATE   tbl_templatesMail set templatename='" & strName.Replace("'", "''") & "', "
                     Sql = Sql & " mt=" & mt & ", mb=" & mb & ", ml=" & ml & ", mr=" & mr & ", ls='" & ls.Replace("'", "''") & "', templateCode=?"
                     Sql = Sql & " where template_Id=" & Mtemplate_Id & ";"
 
                 Else
-                    If ow = 1 And olderTemplate_Id > 0 Then
+                    If overwrite = 1 And olderTemplate_Id > 0 Then
                         Sql = "UPDATE   tbl_templatesMail set templatename='" & strName.Replace("'", "''") & "', "
                         Sql = Sql & " mt=" & mt & ", mb=" & mb & ", ml=" & ml & ", mr=" & mr & ", ls='" & ls.Replace("'", "''") & "', templateCode=?"
                         Sql = Sql & " where template_Id=" & olderTemplate_Id & ";"
                         ' On a confirmed overwrite the clashing row takes this template's content
                         ' and the row being edited is deleted, so one row keeps the name.
-                        Sql2 = "DELETE FROM tbl_templatesMail where template_Id=" & Mtemplate_Id & ";"
+                        deleteSql = "DELETE FROM tbl_templatesMail where template_Id=" & Mtemplate_Id & ";"
 
                     End If
                 End If
@@ -70,8 +70,8 @@ Public Class frmNewMailName
             PubReloadPrintTemplates = True
             PubReloadPrintTemplatesM = True
             Me.Cursor = Cursors.WaitCursor
-            If Sql2 <> "" Then
-                executeQuery(Sql2, conStr)
+            If deleteSql <> "" Then
+                executeQuery(deleteSql, conStr)
                 ' The editor must now point at the surviving row, which also skips the Max lookup
                 ' below.
                 Mtemplate_Id = olderTemplate_Id
@@ -98,10 +98,9 @@ Public Class frmNewMailName
         ' The row being edited is excluded, so re-saving under its own name does not count as a
         ' duplicate.
         Dim strSql As String = "SELECT top 1 template_id FROM tbl_templatesMail WHERE (templateName='" & strName.Replace("'", "''") & "') AND  (template_id<>" & Mtemplate_Id & ");"
-        Dim dataview As New DataView
         ' A result of 0 means no other template has this name.
         checkName = 0
-        dataview = returnDataView(strSql, conStr)
+        Dim dataview As DataView = returnDataView(strSql, conStr)
         If IsNothing(dataview) = False Then
             If dataview.Count > 0 Then
                 checkName = getLongValue(dataview(0)(0).ToString)
@@ -112,8 +111,7 @@ Public Class frmNewMailName
     Public Function GetName() As String
         GetName = ""
         Dim strSql As String = "SELECT top 1 templatename FROM tbl_templatesMail WHERE   (template_id=" & Mtemplate_Id & ");"
-        Dim dataview As New DataView
-        dataview = returnDataView(strSql, conStr)
+        Dim dataview As DataView = returnDataView(strSql, conStr)
 
         If IsNothing(dataview) = False Then
             If dataview.Count > 0 Then

@@ -21,10 +21,10 @@ Public Class frmSaveAs
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim SQL As String
-        Dim rtf As Byte()
-        Dim txt As Byte()
-        Dim strrtf As String
-        Dim strtxt As String
+        Dim htmlBytes As Byte()
+        Dim textBytes As Byte()
+        Dim strHtml As String
+        Dim strText As String
         Dim i As Long
 
         Dim templateName As String = TextBox1.Text
@@ -42,21 +42,21 @@ Public Class frmSaveAs
 
         Dim intType As Integer
 
-        strrtf = P_MailForm.txtHTMLCode.Text & ""
-        strtxt = P_MailForm.txtPlainText.Text & ""
+        strHtml = P_MailForm.txtHTMLCode.Text & ""
+        strText = P_MailForm.txtPlainText.Text & ""
         If P_MailForm.RadioHTML.Checked Then
             intType = 1
         End If
 
-        rtf = ConvertStringToByteArray(strrtf)
-        i = rtf.Length
+        htmlBytes = ConvertStringToByteArray(strHtml)
+        i = htmlBytes.Length
         If i > allowedBytes Then
             MsgBox("The HTML part of this template (" & i & " bytes) is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
             Exit Sub
         End If
 
-        txt = ConvertStringToByteArray(strtxt)
-        i = txt.Length
+        textBytes = ConvertStringToByteArray(strText)
+        i = textBytes.Length
         If i > allowedBytes Then
             MsgBox("The Plain Text part of this template (" & i & " bytes) is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
             Exit Sub
@@ -66,7 +66,7 @@ Public Class frmSaveAs
         SQL = "INSERT INTO tbl_Templates (templateName,templateType,HTML,PlainText,deleted,lastsaved)"
         SQL &= " values ('" & templateName.Replace("'", "''") & "'," & intType & ",?,?,0,?)"
         ' The date goes as a parameter, so no culture's date format is in the SQL.
-        executeQuery(SQL, conStr, rtf, txt, Date.Now)
+        executeQuery(SQL, conStr, htmlBytes, textBytes, Date.Now)
         PubReloadTemplates = True
         PubReloadTemplatesM = True
         MsgBox("Mail Template Saved!", MsgBoxStyle.Information, "Smart Mailer 1.0")
@@ -79,9 +79,7 @@ Public Class frmSaveAs
         Dim strSQL As String
         Dim intCount As Integer
         strSQL = "SELECT top 1 template_id FROM tbl_Templates WHERE (templateName='" & strName.Replace("'", "''") & "') AND (deleted=0);"
-        Dim dv As New DataView
-
-        dv = returnDataView(strSQL, conStr)
+        Dim dv As DataView = returnDataView(strSQL, conStr)
 
         If dv Is Nothing = False Then
             intCount = dv.Count

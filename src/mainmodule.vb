@@ -46,8 +46,7 @@ Module mainmodule
 
         Try
             Dim strSQL As String = "SELECT top 1 FirstName, LastName FROM tbl_MyInfo;"
-            Dim dv As New DataView
-            dv = returnDataView(strSQL, conStr)
+            Dim dv As DataView = returnDataView(strSQL, conStr)
             Dim N As Integer
             If Not dv Is Nothing Then
                 N = dv.Count
@@ -423,11 +422,11 @@ Module mainmodule
             'we create the command similar to our other examples passing the SQL and Con
             Dim cmd As New OleDbCommand(strSql, con)
             'we create the paramater passing the name and the type
-            Dim ImageParam As New OleDbParameter("HTML", OleDbType.Binary)
+            Dim HtmlParam As New OleDbParameter("HTML", OleDbType.Binary)
             'we set the paramater value explicitly ...
-            ImageParam.Value = HTMLByteArray
+            HtmlParam.Value = HTMLByteArray
             'and finally we add the paramater to the command object
-            cmd.Parameters.Add(ImageParam)
+            cmd.Parameters.Add(HtmlParam)
             'now we create a new parameter object
             Dim TextParam As New OleDbParameter("PlainText", OleDbType.Binary)
             'and set the paramater value to the Byte() array
@@ -456,7 +455,7 @@ Module mainmodule
     ''' <summary>
     ''' strSql must contain exactly one ? placeholder for the template bytes.
     ''' </summary>
-    Public Sub InsertMailM(ByVal strSql As String, ByVal conStrDB As String, ByVal HTMLByteArray As Byte())
+    Public Sub InsertMailM(ByVal strSql As String, ByVal conStrDB As String, ByVal TemplateByteArray As Byte())
 
         Dim con As OleDbConnection
         Try
@@ -466,11 +465,11 @@ Module mainmodule
             'we create the command similar to our other examples passing the SQL and Con
             Dim cmd As New OleDbCommand(strSql, con)
             'we create the paramater passing the name and the type
-            Dim ImageParam As New OleDbParameter("templateCode", OleDbType.Binary)
+            Dim TemplateParam As New OleDbParameter("templateCode", OleDbType.Binary)
             'we set the paramater value explicitly ...
-            ImageParam.Value = HTMLByteArray
+            TemplateParam.Value = TemplateByteArray
             'and finally we add the paramater to the command object
-            cmd.Parameters.Add(ImageParam)
+            cmd.Parameters.Add(TemplateParam)
             'once we have everything ready to run (the paramaters have been added)
             'then we open the connection
             con.Open()
