@@ -72,7 +72,7 @@ Public Class frmEditList
 
             If txtListName.Enabled = False Then
                 If cmbLists.SelectedIndex = 0 Then
-                    MsgBox("List name is required!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                    MsgBox("List name is required!", MsgBoxStyle.Critical, P_ApplicationName)
                     Me.Cursor = Cursors.Arrow
                     Exit Sub
                 End If
@@ -82,7 +82,7 @@ Public Class frmEditList
             End If
 
             If listName = "" Then
-                MsgBox("Missing list name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Missing list name!", MsgBoxStyle.Critical, P_ApplicationName)
                 Me.Cursor = Cursors.Arrow
 
                 If txtListName.Enabled = True Then

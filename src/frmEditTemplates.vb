@@ -27,7 +27,7 @@ Public Class frmEditTemplates
 
     Private Sub btnPageSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPageSetup.Click
         If System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
-            MsgBox("This function requires a printer to run!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("This function requires a printer to run!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
         Dim setup As New PageSetup
@@ -56,7 +56,7 @@ Public Class frmEditTemplates
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
             If System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
-                MsgBox("This application requires a printer to run", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("This application requires a printer to run", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             Dim printer As New RichTextPrinter

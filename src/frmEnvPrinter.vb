@@ -42,7 +42,7 @@ Public Class frmEnvPrinter
         Dim numPrinters As Integer = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count
 
         If numPrinters = 0 Then
-            MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
 
@@ -274,7 +274,7 @@ Public Class frmEnvPrinter
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         If boolDemo = True Then
-            MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.vendor.example.", MsgBoxStyle.ApplicationModal + MsgBoxStyle.Information, "Smart Mailer 1.0")
+            MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.vendor.example.", MsgBoxStyle.ApplicationModal + MsgBoxStyle.Information, P_ApplicationName)
             Exit Sub
         End If
 
@@ -297,7 +297,7 @@ Public Class frmEnvPrinter
             Dim numPrinters As Integer = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count
 
             If numPrinters = 0 Then
-                MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Function
             End If
 

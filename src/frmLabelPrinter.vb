@@ -16,7 +16,7 @@ Public Class frmLabelPrinter
 
 	Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
 		If boolDemo Then
-			MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.quavotia.example.", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+			MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.quavotia.example.", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, P_ApplicationName)
 			Exit Sub
 		End If
 
@@ -25,7 +25,7 @@ Public Class frmLabelPrinter
 		Dim RowsPage As Integer
 		Dim iNums As Integer
 		If prnCount = 0 Then
-			MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+			MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 			Exit Sub
 		End If
 		r = SetVariables()
@@ -102,11 +102,11 @@ Public Class frmLabelPrinter
 				canvasH = nHeight - marginTop - marginBottom
 			End If
 			If canvasW < 100 Then
-				MsgBox("The page width is too small!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("The page width is too small!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Return ""
 			End If
 			If canvasH < 100 Then
-				MsgBox("The page height is too small!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("The page height is too small!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Return ""
 			End If
 			' An empty combo makes this conversion throw, and the Catch returns "".
@@ -123,7 +123,7 @@ Public Class frmLabelPrinter
 
 			If (lPaddingL < 0 Or lPaddingR < 0 Or lPaddingT < 0 Or lPaddingB < 0 Or _
 				  marginV < 0 Or marginH < 0) Then
-				MsgBox("All values should be 0 or greater!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("All values should be 0 or greater!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Return ""
 			End If
 			' n labels across or down have n - 1 gaps between them.
@@ -139,12 +139,12 @@ Public Class frmLabelPrinter
 
 			' Both paddings on an axis must fit inside one label.
 			If (labelH < lPaddingT + lPaddingB) Then
-				MsgBox("The Label height is too small or padding values are too big!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("The Label height is too small or padding values are too big!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Return ""
 			End If
 
 			If (labelW < lPaddingL + lPaddingR) Then
-				MsgBox("The Label width is too small or padding values are too big!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("The Label width is too small or padding values are too big!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Return ""
 			End If
 
@@ -165,7 +165,7 @@ Public Class frmLabelPrinter
 		End Try
 
 		If prnCount = 0 Then
-			MsgBox("This function requires a printer to run!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+			MsgBox("This function requires a printer to run!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 			Exit Sub
 		End If
 		Try
@@ -274,7 +274,7 @@ Public Class frmLabelPrinter
 			clr = Color.Black
 			Dim c As Integer = cmbLblType.Items.Count
 			If c < 1 Then
-				MsgBox("You do not have any saved labels!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("You do not have any saved labels!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Me.Close()
 			End If
 		Catch ex As Exception
@@ -459,7 +459,7 @@ Public Class frmLabelPrinter
 
 	Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
 		If boolDemo Then
-			MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.quavotia.example.", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+			MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.quavotia.example.", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, P_ApplicationName)
 			Exit Sub
 		End If
 
@@ -468,7 +468,7 @@ Public Class frmLabelPrinter
 		Try
 			prnCount = PrinterSettings.InstalledPrinters.Count
 			If prnCount = 0 Then
-				MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Smart Mailer 1.0")
+				MsgBox("This application requires a printer to run!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, P_ApplicationName)
 				Exit Sub
 			End If
 			r = SetVariables()

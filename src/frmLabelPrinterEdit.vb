@@ -75,7 +75,7 @@ Public Class frmLabelPrinterEdit
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             If txtName.Text.Trim = "" OrElse returnDataView("SELECT id FROM tbl_labels WHERE name=?;", conStr, txtName.Text.Trim).Count > 0 Then
-                MsgBox("Please enter a new name for this label layout!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Please enter a new name for this label layout!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             executeQuery("INSERT INTO tbl_labels (name, mt, mb, ml, mr, pl, pr, pt, pb, vs, hs, prows, pcolumns, pw, ph, landscape) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?,?,?,?);", conStr, FieldValues().ToArray())
@@ -88,7 +88,7 @@ Public Class frmLabelPrinterEdit
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Try
             If cmbLabels.SelectedIndex < 0 Then Exit Sub
-            If MsgBox("Do you want to delete this label layout?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+            If MsgBox("Do you want to delete this label layout?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                 executeQuery("DELETE FROM tbl_labels WHERE id=?;", conStr, arrIds(cmbLabels.SelectedIndex))
                 LoadLayouts(0)
             End If

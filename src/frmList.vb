@@ -25,18 +25,18 @@ Public Class frmList
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
         Try
             If Not IO.File.Exists(txtFile.Text) Then
-                MsgBox("Please select the text file to import!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Please select the text file to import!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             Dim listName As String = IIf(cmbLists.SelectedIndex > 0, cmbLists.Text, txtListName.Text.Trim)
             If listName = "" Then
-                MsgBox("Missing list name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Missing list name!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             Dim listId As Long = FindList(listName)
             If cmbLists.SelectedIndex < 1 Then
                 If listId <> 0 Then
-                    MsgBox("This list already exists. Please input another name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                    MsgBox("This list already exists. Please input another name!", MsgBoxStyle.Critical, P_ApplicationName)
                     Exit Sub
                 End If
                 executeQuery("INSERT INTO tbl_lists (ListName) VALUES (?);", conStr, listName)
@@ -68,7 +68,7 @@ Public Class frmList
             PubReloadListsMP = True
             PubReloadListEntries = True
             lblResult.Text = imported & " entries imported, " & skipped & " skipped."
-            MsgBox(lblResult.Text, MsgBoxStyle.Information, "Smart Mailer 1.0")
+            MsgBox(lblResult.Text, MsgBoxStyle.Information, P_ApplicationName)
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow
             handleError(Me.Name, "btnImport_Click", ex.Message)

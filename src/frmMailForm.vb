@@ -39,13 +39,13 @@ Public Class frmMailForm
             Dim html As Byte() = ConvertStringToByteArray(txtHTMLCode.Text & "")
             Dim plainText As Byte() = ConvertStringToByteArray(txtPlainText.Text & "")
             If html.Length > allowedBytes Or plainText.Length > allowedBytes Then
-                MsgBox("This template is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("This template is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             executeQuery("UPDATE tbl_Templates SET HTML=?, PlainText=?, templateType=?, lastsaved=? WHERE template_id=?;", conStr, html, plainText, IIf(RadioHTML.Checked, 1, 0), Date.Now, templateId)
             PubReloadTemplates = True
             PubReloadTemplatesM = True
-            MsgBox("Mail Template Saved!", MsgBoxStyle.Information, "Smart Mailer 1.0")
+            MsgBox("Mail Template Saved!", MsgBoxStyle.Information, P_ApplicationName)
         Catch ex As Exception
             handleError(Me.Name, "btnSave_Click", ex.Message)
         End Try

@@ -176,7 +176,7 @@ Partial Public Class frmMain
 
         dv = returnDataView(strQuery, conStr)
         If dv.Count < 1 Then
-            MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
 
@@ -208,7 +208,7 @@ Partial Public Class frmMain
 
         dv = returnDataView(strQuery, conStr)
         If dv.Count < 1 Then
-            MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
 
@@ -291,7 +291,7 @@ Partial Public Class frmMain
 
 
         If boolDemo = True Then
-            MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.vendor.example.", MsgBoxStyle.Information, "Smart Mailer 1.0")
+            MsgBox("Function not allowed in the demo version!  Please purchase a license from http://www.vendor.example.", MsgBoxStyle.Information, P_ApplicationName)
             Exit Sub
         End If
 
@@ -299,7 +299,7 @@ Partial Public Class frmMain
         'getting list of local printers 
         j = PrinterSettings.InstalledPrinters.Count
         If j = 0 Then
-            MsgBox("This application requires a printer to run", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("This application requires a printer to run", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
 
@@ -575,10 +575,10 @@ Partial Public Class frmMain
                     ProgressBar1.Value = 0
                     ProgressBar1.Visible = False
                 Else
-                    MsgBox("No entries are selected for printing.", MsgBoxStyle.Information, "Smart Mailer 1.0")
+                    MsgBox("No entries are selected for printing.", MsgBoxStyle.Information, P_ApplicationName)
                 End If
             Else
-                MsgBox("No entries are selected for printing.", MsgBoxStyle.Information, "Smart Mailer 1.0")
+                MsgBox("No entries are selected for printing.", MsgBoxStyle.Information, P_ApplicationName)
             End If
         Catch ex As Exception
             ' handle general errors 
@@ -937,7 +937,7 @@ Partial Public Class frmMain
     Private Sub MenuItem10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         Try
             If ListView1.SelectedItems.Count > 0 Then
-                If MsgBox("Do you want to delete this campaign?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                If MsgBox("Do you want to delete this campaign?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                     executeQuery("DELETE FROM tbl_campaigns WHERE campaign_id=?;", conStr, getLongValue(ListView1.SelectedItems(0).Tag))
                     LoadCampaigns()
                 End If
@@ -1013,7 +1013,7 @@ Partial Public Class frmMain
     Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
         Try
             If ListView2.SelectedItems.Count > 0 Then
-                If MsgBox("Caution! This action will delete the Mailing List and all its entries. Do you want to continue?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                If MsgBox("Caution! This action will delete the Mailing List and all its entries. Do you want to continue?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                     Dim listId As Long = getLongValue(ListView2.SelectedItems(0).Tag)
                     executeQuery("DELETE FROM tbl_ListEntries WHERE list_id=?;", conStr, listId)
                     executeQuery("DELETE FROM tbl_lists WHERE list_id=?;", conStr, listId)
@@ -1029,7 +1029,7 @@ Partial Public Class frmMain
 
     Private Sub btnAddRecord_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddRecord.Click
         If getLongValue(lblListName.Tag & "") = 0 Then
-            MsgBox("Please select a mailing list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("Please select a mailing list!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
         LoadRecordForm(0)
@@ -1052,7 +1052,7 @@ Partial Public Class frmMain
     Private Sub btnDeleteRecord_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteRecord.Click
         Try
             If ListView4.SelectedItems.Count > 0 Then
-                If MsgBox("Do you want to delete the selected entries?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                If MsgBox("Do you want to delete the selected entries?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                     Dim item As ListViewItem
                     For Each item In ListView4.SelectedItems
                         executeQuery("DELETE FROM tbl_ListEntries WHERE entry_id=?;", conStr, getLongValue(item.Tag))
@@ -1119,7 +1119,7 @@ Partial Public Class frmMain
     Private Sub MenuItem16_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem16.Click
         Try
             If ListView3.SelectedItems.Count > 0 Then
-                If MsgBox("Caution! This action will delete the Email Template. Do you want to continue?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                If MsgBox("Caution! This action will delete the Email Template. Do you want to continue?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                     executeQuery("UPDATE tbl_Templates SET deleted=1 WHERE template_id=?;", conStr, getLongValue(ListView3.SelectedItems(0).Tag))
                     PubReloadTemplatesM = True
                     LoadTemplates()
@@ -1189,7 +1189,7 @@ Partial Public Class frmMain
             message = IIf(rbtMethod2.Checked, "Please enter the mail relay server!", "Please enter the sender domain name!")
         End If
         If message <> "" Then
-            MsgBox(message, MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox(message, MsgBoxStyle.Critical, P_ApplicationName)
             Return ""
         End If
         Return server
@@ -1211,7 +1211,7 @@ Partial Public Class frmMain
             If server = "" Then Exit Sub
             Dim dv As DataView = returnDataView("SELECT e.FirstName, e.LastName, e.email, e.Company, e.Address1, e.Address2, e.City, e.State, e.Zip, e.Phone, e.Fax, e.entry_id FROM tbl_ListEntries e, tbl_lists l WHERE e.list_id=l.list_id AND l.ListName=?;", conStr, cmbMailingList.Text)
             If dv.Count < 1 Then
-                MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("There are no addresses on this list!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             Dim mailType As Integer, html, plainText As String
@@ -1255,9 +1255,9 @@ Partial Public Class frmMain
             SendEmails(dt.DefaultView, txtCompanyName.Text.Trim, txtFromEmail.Text.Trim, txtCampaignName.Text.Trim, mailType, plainText, html, server, good, bad)
             Me.Cursor = Cursors.Arrow
             If good = 1 Then
-                MsgBox("The test message was sent to " & txtTestEmail.Text.Trim & ".", MsgBoxStyle.Information, "Smart Mailer 1.0")
+                MsgBox("The test message was sent to " & txtTestEmail.Text.Trim & ".", MsgBoxStyle.Information, P_ApplicationName)
             Else
-                MsgBox("The test message could not be sent to " & txtTestEmail.Text.Trim & ".", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("The test message could not be sent to " & txtTestEmail.Text.Trim & ".", MsgBoxStyle.Critical, P_ApplicationName)
             End If
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow

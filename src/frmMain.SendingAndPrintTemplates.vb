@@ -320,7 +320,7 @@ Partial Public Class frmMain
         End Try
 
         Me.Cursor = Cursors.Arrow
-        MsgBox("Operation Completed!", MsgBoxStyle.Information, "Smart Mailer 1.0")
+        MsgBox("Operation Completed!", MsgBoxStyle.Information, P_ApplicationName)
         If GroupBox3.Enabled = True Then
             btnDeleteAll.Enabled = True
             btnDeleteSelected.Enabled = True
@@ -488,7 +488,7 @@ Partial Public Class frmMain
         Try
             If ListView6.SelectedItems.Count > 0 Then
                 Dim tId As Long = getLongValue(ListView6.SelectedItems.Item(0).Tag)
-                If MsgBox("Caution! This action will delete the Print Template. Do you want to continue?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                If MsgBox("Caution! This action will delete the Print Template. Do you want to continue?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                     Dim mQuery As String
 
                     mQuery = "DELETE FROM tbl_templatesMail where template_id=" & tId

@@ -25,7 +25,7 @@ Public Class frmNewList
 
             If listName = "" Then
                 'display a message and return
-                MsgBox("Missing list name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Missing list name!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
 
@@ -43,7 +43,7 @@ Public Class frmNewList
                 Me.Close()
             Else
                 'display a message and return
-                MsgBox("Missing list already exists. Please input another name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Missing list already exists. Please input another name!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
 

@@ -22,13 +22,13 @@ Public Class frmNewMailName
         Try
             Dim strName As String = txtName.Text.Trim
             If strName = "" Then
-                MsgBox("Please enter a template name!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Please enter a template name!", MsgBoxStyle.Critical, P_ApplicationName)
                 Return
             End If
             Dim olderTemplate_Id As Long = checkName(strName)
             Dim overwrite As Integer = 0
             If olderTemplate_Id > 0 Then
-                If MsgBox("This template already exists! Do you want to overwrite it?", MsgBoxStyle.YesNo, "Smart Mailer 1.0") = MsgBoxResult.Yes Then
+                If MsgBox("This template already exists! Do you want to overwrite it?", MsgBoxStyle.YesNo, P_ApplicationName) = MsgBoxResult.Yes Then
                     overwrite = 1
                 Else
                     Return
@@ -37,7 +37,7 @@ Public Class frmNewMailName
             Dim templateBytes() As Byte = ConvertStringToByteArray(templateCode)
             ' 3145728 bytes is 3 × 1024 × 1024, the 3MB in the message.
             If templateBytes.Length > 3145728 Then
-                MsgBox("This template is bigger than the allowed size - 3MB", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("This template is bigger than the allowed size - 3MB", MsgBoxStyle.Critical, P_ApplicationName)
                 Return
             End If
             Dim deleteSql As String = ""

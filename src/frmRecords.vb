@@ -26,12 +26,12 @@ Public Class frmRecords
         Try
             Dim email As String = txtEmail.Text.Trim
             If Not IsValidEmail(email) Then
-                MsgBox("Please enter a valid email address!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("Please enter a valid email address!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             Dim dv As DataView = returnDataView("SELECT entry_id FROM tbl_ListEntries WHERE list_id=? AND email=? AND entry_id<>?;", conStr, list_id, email, entry_id)
             If dv.Count > 0 Then
-                MsgBox("This email address is already on this list!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("This email address is already on this list!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
             Dim values As New ArrayList

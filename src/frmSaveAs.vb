@@ -30,12 +30,12 @@ Public Class frmSaveAs
         Dim templateName As String = TextBox1.Text
 
         If templateName = "" Then
-            MsgBox("Please enter a name for this email template!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("Please enter a name for this email template!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         Else
             'check if a email template with this name already exists as we must have unique names
             If checkName(templateName) > 0 Then
-                MsgBox("This name already exists!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+                MsgBox("This name already exists!", MsgBoxStyle.Critical, P_ApplicationName)
                 Exit Sub
             End If
         End If
@@ -51,14 +51,14 @@ Public Class frmSaveAs
         htmlBytes = ConvertStringToByteArray(strHtml)
         i = htmlBytes.Length
         If i > allowedBytes Then
-            MsgBox("The HTML part of this template (" & i & " bytes) is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("The HTML part of this template (" & i & " bytes) is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
 
         textBytes = ConvertStringToByteArray(strText)
         i = textBytes.Length
         If i > allowedBytes Then
-            MsgBox("The Plain Text part of this template (" & i & " bytes) is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, "Smart Mailer 1.0")
+            MsgBox("The Plain Text part of this template (" & i & " bytes) is larger then the maximum size allowed - " & allowedBytes & " bytes!", MsgBoxStyle.Critical, P_ApplicationName)
             Exit Sub
         End If
 
@@ -69,7 +69,7 @@ Public Class frmSaveAs
         executeQuery(SQL, conStr, htmlBytes, textBytes, Date.Now)
         PubReloadTemplates = True
         PubReloadTemplatesM = True
-        MsgBox("Mail Template Saved!", MsgBoxStyle.Information, "Smart Mailer 1.0")
+        MsgBox("Mail Template Saved!", MsgBoxStyle.Information, P_ApplicationName)
         P_MailForm.Close()
         Me.Close()
     End Sub
