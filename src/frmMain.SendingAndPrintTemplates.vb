@@ -37,7 +37,6 @@ Partial Public Class frmMain
 
             Dim strDate As String = strDate1 & " " & strDate2
 
-            sb = New System.Text.StringBuilder
             ' Header lines end in CRLF, and the blank line after the last header separates headers
             ' from body.
             sb.Append("Message-ID: <" & strMessageID & "@" & strDomain & ">" & CrLf)
