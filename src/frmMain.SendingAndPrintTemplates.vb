@@ -508,26 +508,10 @@ Partial Public Class frmMain
     Public Sub LoadListsForMailP()
 
         Try
-            cmbListsP.Items.Clear()
             ' Index 0 is a prompt, so the selection handlers treat only an index above 0 as a real
             ' list.
-            cmbListsP.Items.Add("Select a mailing list to print to")
-            Dim query As String = "SELECT ListName FROM tbl_lists order by ListName;"
-            Dim dv As DataView = returnDataView(query, conStr)
-            Dim count As Integer = dv.Count
-            Dim i As Integer
-
-            If count > 0 Then
-                For i = 0 To count - 1
-                    cmbListsP.Items.Add(dv.Item(i).Item(0).ToString)
-                Next
-            End If
-            dv = Nothing
+            FillCombo(cmbListsP, "Select a mailing list to print to", "SELECT ListName FROM tbl_lists order by ListName;")
             PubReloadListsMP = False
-            ' Clearing the items leaves no selection, so the prompt is selected again.
-            If cmbListsP.SelectedIndex < 0 Then
-                cmbListsP.SelectedIndex = 0
-            End If
         Catch ex As Exception
             handleError(Me.Name, "LoadListsForMailP", ex.Message)
         End Try
@@ -536,24 +520,8 @@ Partial Public Class frmMain
     Public Sub LoadPrintTemplatesM()
 
         Try
-            cmbTemplatesP.Items.Clear()
-
-            cmbTemplatesP.Items.Add("Select a template to use")
-            Dim query As String = "SELECT  templateName FROM tbl_templatesMail   ORDER BY templateName;"
-            Dim dv As DataView = returnDataView(query, conStr)
-            Dim count As Integer = dv.Count
-            Dim i As Integer
-
-            If count > 0 Then
-                For i = 0 To count - 1
-                    cmbTemplatesP.Items.Add(dv.Item(i).Item(0).ToString)
-                Next
-            End If
-            dv = Nothing
+            FillCombo(cmbTemplatesP, "Select a template to use", "SELECT  templateName FROM tbl_templatesMail   ORDER BY templateName;")
             PubReloadPrintTemplatesM = False
-            If cmbTemplatesP.SelectedIndex < 0 Then
-                cmbTemplatesP.SelectedIndex = 0
-            End If
         Catch ex As Exception
             handleError(Me.Name, "LoadPrintTemplatesM", ex.Message)
         End Try
